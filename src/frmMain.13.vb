@@ -13,6 +13,7 @@ Partial Friend Class frmMain
 	''' pairs, and they fill paired lists in WebBrowser3. The blocks must be read in the order the
 	''' file stores them, since every read moves through the same file number 2.
 	''' </summary>
+	Dim rowcount As Integer
 	Private Sub openfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles openfile.Click
         Dim opcolor As Integer
 		Dim rgbval As String
