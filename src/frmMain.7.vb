@@ -271,11 +271,11 @@ Partial Friend Class frmMain
         For a = 0 To 23
             For b = 0 To 45 Step 15
                 Dim c As String, d As String
-                ' Str puts a leading space before positive numbers, so for hours below 10 the
-                ' second character is the digit. For example, Str(7) is " 7", which becomes "07".
-                c = Str(a)
+                ' Str puts a leading space before positive numbers, which LTrim drops; hours
+                ' below 10 get a leading zero. For example, Str(7) is " 7", which becomes "07".
+                c = LTrim(Str(a))
                 If a < 10 Then
-                    c = "0" & Mid(c, 2, 1)
+                    c = "0" & c
                 End If
                 ' For minutes, Str(15) is " 15", so Mid from position 2 gives "15". Str(0) gives
                 ' only "0", hence the "00" override.

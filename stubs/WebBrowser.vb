@@ -36,10 +36,13 @@ Namespace Global.System.Windows.Forms
             RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(Nothing))
         End Sub
 
+        ''' <summary>The text of the page's body, a line for each block.</summary>
         Friend ReadOnly Property PageText As String
             Get
                 If Page Is Nothing Then Return ""
-                Dim text As String = HtmlEntity.DeEntitize(Page.Body.Node.InnerText)
+                Dim html As String = Regex.Replace(Page.Body.Node.InnerHtml, "<(script|style)\b[\s\S]*?</\1>", "", RegexOptions.IgnoreCase)
+                html = Regex.Replace(html, "<(br|/p|/h\d|/tr|/li|/div|/option|/table)\b[^>]*>", vbLf, RegexOptions.IgnoreCase)
+                Dim text As String = HtmlEntity.DeEntitize(Regex.Replace(Regex.Replace(html, "</td>", " "), "<[^>]*>", ""))
                 Return Regex.Replace(Regex.Replace(text, "[ \t]+", " "), "\s*\n\s*", vbCrLf).Trim()
             End Get
         End Property
