@@ -15,6 +15,9 @@ Public Class ProgramFixture
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "dcolour-" & Guid.NewGuid.ToString("N"))
     Public ReadOnly File As String = Path.Combine(Folder, "previous.dcd")
     Friend ReadOnly Form As frmMain
+    ''' <summary>The activity page's quarter hours as the start left them: text and shade.</summary>
+    Public ReadOnly StartDay As String()
+    Public ReadOnly StartPage As String
 
     ''' <summary>Opens a previous file, saved with its own person and day: No, then its name.</summary>
     Public Sub New()
@@ -28,7 +31,8 @@ Public Class ProgramFixture
         Answer("No")
         Dialog("Open Previous Database", File)
         Form = WaitFor(Function() Application.OpenForms.OfType(Of frmMain)().FirstOrDefault(Function(f) f.Visible))
-        WaitFor(Function() Run(Function() Text(Form.WebBrowser1).Contains("Welcome")))
+        StartPage = WaitFor(Function() Run(Function() If(Form.WebBrowser1.Visible, Text(Form.WebBrowser1), Nothing)))
+        StartDay = Run(Function() Enumerable.Range(0, 96).Select(Function(i) CStr(Dom(Form.WebBrowser2).GetElementById("today").options(i).text & " " & Dom(Form.WebBrowser2).GetElementById("today").options(i).style.backgroundColor)).ToArray())
     End Sub
 
     ''' <summary>Runs a step on the program's thread.</summary>

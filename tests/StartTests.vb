@@ -1,4 +1,7 @@
-' Jobs 1 to 4: the start.
+' Jobs 1 to 4 (the start) and 25 (Exit): the jobs that end the program run the built dcolour.exe as a
+' child process under the same display, answered with xdotool.
+Imports System.IO
+
 <Collection("program")>
 Public Class StartTests
     Private ReadOnly P As ProgramFixture
@@ -9,14 +12,87 @@ Public Class StartTests
 
     <Fact>
     Public Sub PreviousFileShowsItsOwnDayInShadesAndTheWelcomePage()
-        Dim today = P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser2).GetElementById("today"))
-        Assert.Equal(96, P.Run(Function() today.options.length))
-        Assert.Equal("00:00|Sleeping", P.Run(Function() today.options(0).text))
-        Assert.Equal("#F3FFF3", P.Run(Function() today.options(0).style.backgroundColor))
-        Assert.Equal("10:00|Running", P.Run(Function() today.options(40).text))
-        Assert.Equal("#72FF72", P.Run(Function() today.options(40).style.backgroundColor))
-        Assert.Equal("19:30|Swimming slowly", P.Run(Function() today.options(78).text))
-        Assert.Contains("Welcome to Diet by Colours", P.Run(Function() ProgramFixture.Text(P.Form.WebBrowser1)))
-        Assert.True(P.Run(Function() P.Form.WebBrowser1.Visible))
+        Assert.Equal(96, P.StartDay.Length)
+        ' MET 0.9: 255 - Int(0.9 * 255 / 18) = 243 = F3; Running, MET 10: 255 - 141 = 114 = 72;
+        ' Swimming slowly, MET 6: 255 - 85 = 170 = AA.
+        Assert.Equal("00:00|Sleeping #F3FFF3", P.StartDay(0))
+        Assert.Equal("10:00|Running #72FF72", P.StartDay(40))
+        Assert.Equal("19:30|Swimming slowly #AAFFAA", P.StartDay(78))
+        Assert.Contains("Welcome to Diet by Colours", P.StartPage)
     End Sub
+
+    <Fact>
+    Public Sub NewFileIsACopyOfTheTemplateWithTheExtensionReplaced()
+        Dim others As String() = Windows("^WinDiets")
+        Using child As New Child("Yes")
+            Answer("Create New Database", Path.Combine(P.Folder, "new.txt"))
+            ProgramFixture.WaitFor(Function() Windows("^WinDiets").Except(others).Any())
+            Assert.Equal(File.ReadAllBytes(Path.Combine(ProgramFixture.Bin, "dcolour.mdb")), File.ReadAllBytes(Path.Combine(P.Folder, "new.dcd")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelEndsTheProgram()
+        Using child As New Child("Cancel")
+            Assert.True(child.Process.WaitForExit(20000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFileThatIsNotADatabaseGivesTheMessageThenEnds()
+        Dim notes As String = Path.Combine(P.Folder, "notes.dcd")
+        File.WriteAllText(notes, "not a database")
+        Using child As New Child("No")
+            Answer("Open Previous Database", notes)
+            Press("OK")
+            Assert.True(child.Process.WaitForExit(20000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FileExitEndsTheProgram()
+        Dim others As String() = Windows("^WinDiets")
+        Using child As New Child("Yes")
+            Answer("Create New Database", Path.Combine(P.Folder, "exit.dcd"))
+            Dim main As String = ProgramFixture.WaitFor(Function() Windows("^WinDiets").Except(others).SingleOrDefault())
+            ' File is the menu bar's first item, Exit the third item of its menu.
+            Xdo("mousemove --window " & main & " 15 10 click 1")
+            Threading.Thread.Sleep(500)
+            Xdo("mousemove --window " & main & " 27 68 click 1")
+            Assert.True(child.Process.WaitForExit(20000))
+        End Using
+    End Sub
+
+    ''' <summary>The built program, started and its first message box answered; ended if still running.</summary>
+    Private Class Child
+        Implements IDisposable
+        Public ReadOnly Process As Process = Process.Start(New ProcessStartInfo("mono", "dcolour.exe") With {.WorkingDirectory = ProgramFixture.Bin, .UseShellExecute = False})
+
+        Public Sub New(button As String)
+            Press(button)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Not Process.HasExited Then Process.Kill()
+            Process.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Sub Press(button As String)
+        Xdo("mousemove --window " & ProgramFixture.WaitFor(Function() Windows("^" & button & "$").Single()) & " 5 5 click 1")
+    End Sub
+
+    Private Shared Sub Answer(dialog As String, name As String)
+        ProgramFixture.WaitFor(Function() Windows("^" & dialog & "$").Length = 1)
+        Xdo("type --delay 10 " & name)
+        Xdo("key Return")
+    End Sub
+
+    Private Shared Function Windows(name As String) As String()
+        Return Xdo("search --onlyvisible --name """ & name & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+    End Function
+
+    Private Shared Function Xdo(arguments As String) As String
+        Return ProgramFixture.Shell("xdotool", arguments)
+    End Function
 End Class
