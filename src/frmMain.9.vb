@@ -111,8 +111,7 @@ Partial Friend Class frmMain
         Dim bmi As Double
         ' Rounds the same way as the displayed value, so the colour band matches the number shown.
         bmi = Math.Round(perday / ht ^ 2, 2)
-        ' Under 18 is red, under 20 pink, under 25.01 green, under 29.99 pink and above 29.99 red.
-        ' Exactly 29.99 matches no branch and keeps its earlier colour.
+        ' Under 18 is red, under 20 pink, under 25.01 green, up to 29.99 pink and above 29.99 red.
         If bmi < 18 Then
             If dowhat = "foods" Then
                 WebBrowser3.Document.DomDocument.GetElementById("bmi").Style.backgroundColor = "red"
@@ -131,7 +130,7 @@ Partial Friend Class frmMain
             Else
                 WebBrowser2.Document.DomDocument.GetElementById("bmi").Style.backgroundColor = "green"
             End If
-        ElseIf bmi < 29.99 Then
+        ElseIf bmi <= 29.99 Then
             If dowhat = "foods" Then
                 WebBrowser3.Document.DomDocument.GetElementById("bmi").Style.backgroundColor = "pink"
             Else
