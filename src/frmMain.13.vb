@@ -15,7 +15,7 @@ Partial Friend Class frmMain
 	''' </summary>
 	Dim rowcount As Integer
 	Private Sub openfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles openfile.Click
-        Dim opcolor As Integer
+        Dim opcolor As Single
 		Dim rgbval As String
         Dim strread1 As String
         Dim strread2 As String
@@ -37,7 +37,7 @@ Partial Friend Class frmMain
 				Input(2, strread1)
 				Input(2, strread2)
                 ' Figures from 0 to 18 map to shades from 255 down to 0. For example, figure 9
-                ' gives 127.5, which is stored as 128 and becomes 127, or "7F", giving "#7FFF7F".
+                ' gives 127.5, Int gives 127, so 128 or "80", giving "#80FF80" as at the start.
                 opcolor = (Val(strread2) * 255) / 18
                 opcolor = 255 - Int(opcolor)
 				rgbval = Hex(opcolor)
