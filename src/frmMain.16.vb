@@ -159,7 +159,7 @@ Partial Friend Class frmMain
                     an += "pink"
                 Case Is < 25.01
                     an += "green"
-                Case Is < 29.99
+                Case Is <= 29.99
                     an += "pink"
                 Case Is > 29.99
                     an += "red"
