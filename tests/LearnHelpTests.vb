@@ -1,0 +1,76 @@
+' Jobs 26 to 30: the Learn pages, Portions, the video, Help, and the day saved at closing.
+Imports System.ComponentModel
+Imports System.IO
+
+<Collection("program")>
+Public Class LearnHelpTests
+    Private ReadOnly P As ProgramFixture
+
+    Public Sub New(fixture As ProgramFixture)
+        P = fixture
+    End Sub
+
+    <Fact>
+    Public Sub LearnMenuShowsEachTopicsPage()
+        Dim pages As New Dictionary(Of MenuItem, String) From {
+            {P.Form.MenuItem2, "<h1>Dieting"}, {P.Form.bookperson, "<h1>Personal Data"}, {P.Form.MenuItem4, "<h1>Activity"},
+            {P.Form.MenuItem8, "<h1>Food Composition"}, {P.Form.MenuItem9, "<h1>Enough?"}, {P.Form.mnuHealthy, "<h1>Healthy Eating"}}
+        For Each page In pages
+            P.Click(page.Key)
+            ProgramFixture.WaitFor(Function() P.Run(Function() ProgramFixture.Text(P.Form.WebBrowser1).Contains(page.Value)))
+            Assert.True(P.Run(Function() P.Form.WebBrowser1.Visible))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub PortionsShowsThePicturesAndHidesPrint()
+        P.Click(P.Form.mnuPics)
+        Dim page As String = P.Run(Function() ProgramFixture.Text(P.Form.WebBrowser1))
+        Assert.Contains("Food Pictures", page)
+        Assert.Contains("<img src='" & ProgramFixture.Bin & "\portions.jpg'>", page)
+        Assert.True(File.Exists(Path.Combine(ProgramFixture.Bin, "portions.jpg")))
+        Assert.False(P.Run(Function() P.Form.mnuPrint.Visible))
+        P.Click(P.Form.MenuItem11)
+        Assert.True(P.Run(Function() P.Form.mnuPrint.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub VideoRunsAndTheProgramWaitsForIt()
+        Dim clicked As IAsyncResult = P.Form.BeginInvoke(Sub() P.Form.mnuVid.PerformClick())
+        ProgramFixture.WaitFor(Function() ProgramFixture.Shell("xdotool", "search --name ""^Video of Program$""") <> "")
+        Assert.False(clicked.IsCompleted)
+        ProgramFixture.WaitFor(Function() clicked.IsCompleted)
+        Assert.Equal("", ProgramFixture.Shell("xdotool", "search --name ""^Video of Program$"""))
+    End Sub
+
+    <Fact>
+    Public Sub WithoutTheVideoTheProgramSaysSo()
+        Dim video As String = Path.Combine(ProgramFixture.Bin, "video.exe")
+        File.Move(video, video & ".away")
+        Try
+            P.Form.BeginInvoke(Sub() P.Form.mnuVid.PerformClick())
+            Assert.Equal("Problem accessing video.", P.Answer("OK"))
+        Finally
+            File.Move(video & ".away", video)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HelpShowsTheHelpPage()
+        P.Click(P.Form.MenuItem11)
+        Dim page As String = P.Run(Function() ProgramFixture.Text(P.Form.WebBrowser1))
+        Assert.Contains("<u>Help</u>", page)
+        Assert.Contains("<li>Enter your details from the Personal menu</li>", page)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingWritesTheActivityDayIntoTheFile()
+        P.Click(P.Form.mnuAct)
+        P.Run(Sub() ProgramFixture.Dom(P.Form.WebBrowser2).GetElementById("findmet").value = "Office job")
+        ProgramFixture.WaitFor(Function() P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser2).GetElementById("metactdo").options(78).text = "Watching television"))
+        ' Closing the window raises Closing, as here, before the program ends.
+        P.Run(Sub() GetType(Form).GetMethod("OnClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(P.Form, {New CancelEventArgs()}))
+        Dim day As String = "select met from metdiet where type=TYPE order by mins"
+        Assert.Equal(ProgramFixture.Sql(P.File, day.Replace("TYPE", "2")), ProgramFixture.Sql(P.File, day.Replace("TYPE", "4")))
+    End Sub
+End Class
