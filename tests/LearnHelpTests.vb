@@ -65,12 +65,12 @@ Public Class LearnHelpTests
 
     <Fact>
     Public Sub ClosingWritesTheActivityDayIntoTheFile()
-        P.Click(P.Form.mnuAct)
-        P.Run(Sub() ProgramFixture.Dom(P.Form.WebBrowser2).GetElementById("findmet").value = "Office job")
-        ProgramFixture.WaitFor(Function() P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser2).GetElementById("metactdo").options(78).text = "Watching television"))
+        Dim day As String = "select activity from mets, metdiet where mets.id = metdiet.met and type = 4 order by mins"
+        ProgramFixture.Sql(P.File, "update metdiet set met = 22 where type = 4") ' Sprinting, in no day of the page's
         ' Closing the window raises Closing, as here, before the program ends.
         P.Run(Sub() GetType(Form).GetMethod("OnClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(P.Form, {New CancelEventArgs()}))
-        Dim day As String = "select met from metdiet where type=TYPE order by mins"
-        Assert.Equal(ProgramFixture.Sql(P.File, day.Replace("TYPE", "2")), ProgramFixture.Sql(P.File, day.Replace("TYPE", "4")))
+        Dim shown As String = P.Run(Function() String.Join(vbLf, Enumerable.Range(0, 96).Select(Function(i) CStr(ProgramFixture.Dom(P.Form.WebBrowser2).GetElementById("metactdo").options(i).text))))
+        Assert.Equal(shown, ProgramFixture.Sql(P.File, day))
+        Assert.DoesNotContain("Sprinting", shown)
     End Sub
 End Class
