@@ -63,12 +63,37 @@ Public Class StartTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OnANarrowScreenTheWarningPageComesBeforeTheFileIsOpened()
+        Dim notes As String = Path.Combine(P.Folder, "narrow.dcd")
+        File.WriteAllText(notes, "not a database")
+        Using narrow As Process = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -screen 0 800x600x24") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Screen = ":" & narrow.StandardOutput.ReadLine()
+            Try
+                Using child As New Child("No")
+                    Answer("Open Previous Database", notes)
+                    ' 1024 or wider, the file would be opened: "The file can not be used" and the end.
+                    Threading.Thread.Sleep(3000)
+                    Assert.Empty(Windows("^OK$"))
+                    Assert.False(child.Process.HasExited)
+                End Using
+            Finally
+                Screen = Nothing
+                narrow.Kill()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The display of the child and of xdotool; Nothing for the tests' own.</summary>
+    Private Shared Screen As String
+
     ''' <summary>The built program, started and its first message box answered; ended if still running.</summary>
     Private Class Child
         Implements IDisposable
-        Public ReadOnly Process As Process = Process.Start(New ProcessStartInfo("mono", "dcolour.exe") With {.WorkingDirectory = ProgramFixture.Bin, .UseShellExecute = False})
+        Public ReadOnly Process As Process
 
         Public Sub New(button As String)
+            Process = Process.Start(New ProcessStartInfo("env", If(Screen Is Nothing, "", "DISPLAY=" & Screen) & " mono dcolour.exe") With {.WorkingDirectory = ProgramFixture.Bin, .UseShellExecute = False})
             Press(button)
         End Sub
 
@@ -93,6 +118,6 @@ Public Class StartTests
     End Function
 
     Private Shared Function Xdo(arguments As String) As String
-        Return ProgramFixture.Shell("xdotool", arguments)
+        Return ProgramFixture.Shell("env", If(Screen Is Nothing, "", "DISPLAY=" & Screen) & " xdotool " & arguments)
     End Function
 End Class
