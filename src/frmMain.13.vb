@@ -6,6 +6,7 @@ Partial Friend Class frmMain
 	Inherits System.Windows.Forms.Form
 	
 	
+	Dim rowcount As Integer
 	''' <summary>
 	''' Reads a saved day file and writes its contents into lists on two embedded web pages. The
 	''' first 96 activity and figure pairs fill the time-slot lists in WebBrowser2. Each figure also
@@ -13,7 +14,6 @@ Partial Friend Class frmMain
 	''' pairs, and they fill paired lists in WebBrowser3. The blocks must be read in the order the
 	''' file stores them, since every read moves through the same file number 2.
 	''' </summary>
-	Dim rowcount As Integer
 	Private Sub openfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles openfile.Click
         Dim opcolor As Single
 		Dim rgbval As String
