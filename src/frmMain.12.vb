@@ -69,6 +69,7 @@ Private Sub savefile_Click(ByVal sender As System.Object, ByVal e As System.Even
       Next
       FileClose(2)
     Catch h As Exception
+      FileClose(2)
       MsgBox(h.Message)
     End Try
   End If

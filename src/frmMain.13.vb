@@ -27,6 +27,7 @@ Partial Friend Class frmMain
 			' File number 2 is used by every Input call below and by the closing FileClose, so all
 			' of them must use the same number.
 			FileOpen(2, OpenFileDialog1.FileName, OpenMode.Input, OpenAccess.Read)
+			Try
 			' rowcount is class state that is shared with the For loops below; here it runs from 0
 			' to 95, so exactly 96 pairs are read.
 			rowcount = 0
@@ -67,7 +68,7 @@ Partial Friend Class frmMain
 				Input(2, strread3)
 				' The background comes from opencolor, which is given both the entry and its
 				' value.
-				WebBrowser3.Document.DomDocument.GetElementById("br").options(rowcount).style.backgroundColor = opencolor(strread2, strread3)
+				WebBrowser3.Document.DomDocument.GetElementById("br").options(rowcount).style.backgroundColor = opencolor(strread2, Val(strread3))
 				WebBrowser3.Document.DomDocument.GetElementById("br").options(rowcount).text = strread2
 				WebBrowser3.Document.DomDocument.GetElementById("br2").options(rowcount).text = strread3
 			Next rowcount
@@ -79,7 +80,7 @@ Partial Friend Class frmMain
 			For rowcount = 0 To CInt(strread1)
 				Input(2, strread2)
 				Input(2, strread3)
-				WebBrowser3.Document.DomDocument.GetElementById("as").options(rowcount).style.backgroundColor = opencolor(strread2, strread3)
+				WebBrowser3.Document.DomDocument.GetElementById("as").options(rowcount).style.backgroundColor = opencolor(strread2, Val(strread3))
 				WebBrowser3.Document.DomDocument.GetElementById("as").options(rowcount).text = strread2
 				WebBrowser3.Document.DomDocument.GetElementById("as2").options(rowcount).text = strread3
 			Next rowcount
@@ -90,7 +91,7 @@ Partial Friend Class frmMain
 			For rowcount = 0 To CInt(strread1)
 				Input(2, strread2)
 				Input(2, strread3)
-				WebBrowser3.Document.DomDocument.GetElementById("lu").options(rowcount).style.backgroundColor = opencolor(strread2, strread3)
+				WebBrowser3.Document.DomDocument.GetElementById("lu").options(rowcount).style.backgroundColor = opencolor(strread2, Val(strread3))
 				WebBrowser3.Document.DomDocument.GetElementById("lu").options(rowcount).text = strread2
 				WebBrowser3.Document.DomDocument.GetElementById("lu2").options(rowcount).text = strread3
 			Next rowcount
@@ -101,7 +102,7 @@ Partial Friend Class frmMain
 			For rowcount = 0 To CInt(strread1)
 				Input(2, strread2)
 				Input(2, strread3)
-				WebBrowser3.Document.DomDocument.GetElementById("ps").options(rowcount).style.backgroundColor = opencolor(strread2, strread3)
+				WebBrowser3.Document.DomDocument.GetElementById("ps").options(rowcount).style.backgroundColor = opencolor(strread2, Val(strread3))
 				WebBrowser3.Document.DomDocument.GetElementById("ps").options(rowcount).text = strread2
 				WebBrowser3.Document.DomDocument.GetElementById("ps2").options(rowcount).text = strread3
 			Next rowcount
@@ -112,7 +113,7 @@ Partial Friend Class frmMain
 			For rowcount = 0 To CInt(strread1)
 				Input(2, strread2)
 				Input(2, strread3)
-				WebBrowser3.Document.DomDocument.GetElementById("em").options(rowcount).style.backgroundColor = opencolor(strread2, strread3)
+				WebBrowser3.Document.DomDocument.GetElementById("em").options(rowcount).style.backgroundColor = opencolor(strread2, Val(strread3))
 				WebBrowser3.Document.DomDocument.GetElementById("em").options(rowcount).text = strread2
 				WebBrowser3.Document.DomDocument.GetElementById("em2").options(rowcount).text = strread3
 			Next rowcount
@@ -123,12 +124,16 @@ Partial Friend Class frmMain
 			For rowcount = 0 To CInt(strread1)
 				Input(2, strread2)
 				Input(2, strread3)
-				WebBrowser3.Document.DomDocument.GetElementById("es").options(rowcount).style.backgroundColor = opencolor(strread2, strread3)
+				WebBrowser3.Document.DomDocument.GetElementById("es").options(rowcount).style.backgroundColor = opencolor(strread2, Val(strread3))
 				WebBrowser3.Document.DomDocument.GetElementById("es").options(rowcount).text = strread2
 				WebBrowser3.Document.DomDocument.GetElementById("es2").options(rowcount).text = strread3
 			Next rowcount
-			' The file is closed only after all six blocks have been read.
+			' The file is closed after all six blocks have been read, or when a read fails.
 			FileClose(2)
+			Catch h As Exception
+				FileClose(2)
+				MsgBox(h.Message)
+			End Try
 		End If
 	End Sub
 End Class

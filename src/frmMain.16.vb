@@ -64,6 +64,7 @@ Partial Friend Class frmMain
             ' Each file is read in a fixed order. First come 96 value pairs, whose second field is
             ' summed into t. Then come six groups, each a count followed by food/portion pairs. A
             ' file with a different layout throws on Input or CInt.
+            Try
             For b = 0 To OpenFileDialog1.FileNames.Length() - 1
                 FileOpen(2, OpenFileDialog1.FileNames(b), OpenMode.Input, OpenAccess.Read)
                 For a = 0 To 95
@@ -95,6 +96,12 @@ Partial Friend Class frmMain
                 Next c
                 FileClose(2)
             Next b
+            Catch h As Exception
+                FileClose(2)
+                MsgBox(h.Message)
+                OpenFileDialog1.Multiselect = False
+                Exit Sub
+            End Try
             ' Dividing by the number of files turns the sums into per-day averages. Both t and
             ' tot(1..46) use the same divisor.
             t /= OpenFileDialog1.FileNames.Length

@@ -157,7 +157,8 @@ Public Class OutputTests
     End Function
 
     <Fact> Public Sub OpenDayFileGivesBackTheSavedQuarterHoursAndMealsWithTheirColours()
-        DayMeals()
+        ' the day's meals and a Banana added with no grams chosen
+        Meals("br", "Bran flakes, fortified", "45", "br", "Semi-skimmed milk", "200", "lu", "Fish fingers, grilled", "84", "em", "Shepherd's pie", "250", "es", "Banana", "")
         P.Run(Sub() ' 10:00 Running (MET 10) as the page's putmet does: 255 - Int(10*255/18 = 141.7) = 114 = 72
                   Dim d = ProgramFixture.Dom(P.Form.WebBrowser2)
                   d.GetElementById("today").options(40).text = "10:00|Running"
@@ -177,8 +178,14 @@ Public Class OutputTests
                       d.GetElementById("metfigdo").options(q).text = ""
                   Next
               End Sub)
+        ' a day file cut short: the reading error is shown, and the next day file opens
+        File.WriteAllLines(Path.Combine(P.Folder, "cut.dbc"), File.ReadAllLines(Path.Combine(P.Folder, "round.dbc")).Take(100))
+        P.Form.BeginInvoke(Sub() P.Form.openfile.PerformClick())
+        P.Dialog("Open Day File", Path.Combine(P.Folder, "cut.dbc"))
+        Assert.Equal("Input past end of file.", P.Answer("OK"))
         P.Form.BeginInvoke(Sub() P.Form.openfile.PerformClick())
         P.Dialog("Open Day File", Path.Combine(P.Folder, "round.dbc"))
+        ProgramFixture.WaitFor(Function() P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser2).GetElementById("metactdo").options(95).text <> ""))
         Assert.Equal(saved, Day())
     End Sub
 End Class
