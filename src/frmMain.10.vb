@@ -240,8 +240,8 @@ Partial Friend Class frmMain
                 If tot(1) > 0 Then
                     If nun(b) = 2 Then an = an & "<br>(" & Math.Round(tot(2) * 3700 / tot(1), 1) & "%E)"
                     If nun(b) = 3 Then an = an & "<br>(" & Math.Round(tot(3) * 3700 / tot(1), 1) & "%E)"
-                    If nun(b) = 20 Then an = an & "<br>(" & Math.Round(tot(20) * 3700 / tot(1), 1) & "%E)"
-                    If nun(b) = 25 Then an = an & "<br>(" & Math.Round(tot(25) * 3700 / tot(1), 1) & "%E)"
+                    If nun(b) = 20 Then an = an & "<br>(" & Math.Round(tot(20) * 2900 / tot(1), 1) & "%E)"
+                    If nun(b) = 25 Then an = an & "<br>(" & Math.Round(tot(25) * 1600 / tot(1), 1) & "%E)"
                     If nun(b) = 6 Then an = an & "<br>(" & Math.Round(tot(6) * 1700 / tot(1), 1) & "%E)"
                     If nun(b) = 29 Then an = an & "<br>(" & Math.Round(tot(29) * 1600 / tot(1), 1) & "%E)"
                     If nun(b) = 27 Then an = an & "<br>(" & Math.Round(tot(27) * 1600 / tot(1), 1) & "%E)"

@@ -267,10 +267,10 @@ Partial Friend Class frmMain
                             an += "<br>(" & CStr(Math.Round(tot(3) * 3700 / tot(1), 1)) & "%E)"
                         End If
                         If nun(b) = 20 Then ' 20 = alcohol
-                            an += "<br>(" & CStr(Math.Round(tot(20) * 3700 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & CStr(Math.Round(tot(20) * 2900 / tot(1), 1)) & "%E)"
                         End If
                         If nun(b) = 25 Then ' 25 = complex carbs
-                            an += "<br>(" & CStr(Math.Round(tot(25) * 3700 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & CStr(Math.Round(tot(25) * 1600 / tot(1), 1)) & "%E)"
                         End If
                         If nun(b) = 6 Then 'sugars
                             an += "<br>(" & CStr(Math.Round(tot(6) * 1700 / tot(1), 1)) & "%E)"

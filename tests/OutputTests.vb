@@ -69,7 +69,11 @@ Public Class OutputTests
         Assert.Contains("<td>Energy</td><td>Energy</td><td>Total fat</td><td>Saturated fat</td><td>Carbohydrate</td>", html)
         ' kJ 1404*.45 + 198*2 + 875*.84 + 440*2.5 = 2862.8; kcal 684.2; fat 24.36 g, 24.36*3700/2862.8 = 31.5 %E.
         Assert.Contains("<td>2863</td><td>684</td><td>24.4<br>(31.5%E)</td>", html)
+        Assert.Contains("<td>54.2<br>(30.3%E)</td>", html) ' starch at 16 kJ/g: 54.18*1600/2862.8
         Assert.Contains("<td>16<br><font color=red>2N</font></td>", html) ' carotene: milk 8*2, fish fingers and pie N
+        ' alcohol at 29 kJ/g: Red wine 125 g, 12 g of 356.25 kJ = 97.7 %E
+        Meals("es", "Red wine", "125")
+        Assert.Contains("<td>12<br>(97.7%E)</td>", Page(P.Form.mnuTab))
     End Sub
 
     <Fact> Public Sub DiaryPutsEachMealBetweenItsQuarterHours()
@@ -102,7 +106,15 @@ Public Class OutputTests
         Assert.Contains("background-color:#5353FF'></td><td style='width:61;text-align:center;color:yellow;background-color:#B0B0FF'>", html)
         Assert.Contains("#0000FF'><b> &#8730; </b></td><td style='width:61;text-align:center;color:yellow;background-color:#E1E1FF'>", html)
         Assert.Contains("<td>1431</td><td>342</td>", html) ' kJ 2862.8/2
+        Assert.Contains("<td>27.1<br>(30.3%E)</td>", html) ' starch 54.18/2 at 16 kJ/g
         Assert.Contains("<td>8<br><font color=red>2N</font></td>", html) ' carotene 16/2; N counted over both files
+        ' alcohol at 29 kJ/g: Red wine 125 g, 12 g of 356.25 kJ (85 kcal) = 97.7 %E
+        Dim c = DayFile("c.dbc", "Sleeping", "0.9", "0", "Red wine", "125", "-1", "-1", "-1", "-1", "-1")
+        P.Form.BeginInvoke(Sub() P.Form.MenuItem10.PerformClick())
+        P.Answer("OK")
+        P.Dialog("Open Day File", c)
+        html = ProgramFixture.WaitFor(Function() P.Run(Function() If(ProgramFixture.Text(P.Form.WebBrowser1).Contains("Energy Intake (kcal): 85<"), ProgramFixture.Text(P.Form.WebBrowser1), Nothing)))
+        Assert.Contains("<td>12<br>(97.7%E)</td>", html)
     End Sub
 
     ''' <summary>A day file as Save Day File writes it: 96 quarter hours of one activity, then the six meals
