@@ -107,14 +107,14 @@ Partial Friend Class frmMain
                         ' The injected button writes the food name into the page's use element.
                         ' The check at the end of this case picks that up on a later tick and
                         ' switches to the foods view.
-                        an = an & " If you want to use """ & WebBrowser1.Document.DomDocument.GetElementById("put1").options(a).text & """" & " click this button: <input type=button value='Use Food' onclick='document.getElementById(""use"").value=""" & WebBrowser1.Document.DomDocument.GetElementById("put1").options(a).text & """'>"
+                        an = an & " If you want to use """ & WebBrowser1.Document.DomDocument.GetElementById("put1").options(a).text & """" & " click this button: <input type=button value='Use Food' onclick='document.getElementById(""use"").value=""" & Replace(Replace(WebBrowser1.Document.DomDocument.GetElementById("put1").options(a).text, """", "\"""), "'", "&#39;") & """'>"
                     End If
 
                     If enn2 < enn1 Then
                         an = """" & WebBrowser1.Document.DomDocument.GetElementById("put2").options(b).text & """ has "
                         an = an & Math.Round(enn2 * 100 / enn1, 0) & "%" : an = an & " of the amount of energy as """
                         an = an & WebBrowser1.Document.DomDocument.GetElementById("put1").options(a).text & """."
-                        an = an & " If you want to use """ & WebBrowser1.Document.DomDocument.GetElementById("put2").options(b).text & """" & " click this button: <input type=button value='Use Food' onclick='document.getElementById(""use"").value=""" & WebBrowser1.Document.DomDocument.GetElementById("put2").options(b).text & """'>"
+                        an = an & " If you want to use """ & WebBrowser1.Document.DomDocument.GetElementById("put2").options(b).text & """" & " click this button: <input type=button value='Use Food' onclick='document.getElementById(""use"").value=""" & Replace(Replace(WebBrowser1.Document.DomDocument.GetElementById("put2").options(b).text, """", "\"""), "'", "&#39;") & """'>"
                     End If
                     WebBrowser1.Document.DomDocument.GetElementById("comp").InnerHtml = an
                 End If

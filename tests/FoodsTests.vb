@@ -1,4 +1,7 @@
 ' Jobs 10 to 15: the food window (mnuFoo, Find Foods, Timer1_Tick "foods"), opencolor, Compare Foods.
+Imports System.Net
+Imports System.Text.RegularExpressions
+
 <Collection("program")>
 Public Class FoodsTests
     Private ReadOnly P As ProgramFixture
@@ -155,6 +158,19 @@ Public Class FoodsTests
         ProgramFixture.WaitFor(Function() P.Run(Function() P.Form.WebBrowser3.Visible AndAlso Not P.Form.WebBrowser1.Visible AndAlso P.Form.mnuFifoods.Visible))
         ' 198 * 255 / 3700 = 13.6 -> 242 = F2
         Assert.Equal("Semi-skimmed milk #FFF2F2|", Options(P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser3)), "put"))
+    End Sub
+
+    <Fact>
+    Public Sub CompareFoodsUseFoodTakesANameWithAnApostrophe()
+        P.Click(P.Form.mnuSearch)
+        Dim page = P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser1))
+        Dim comp = Compare(page, "pie", "cheddar", 0, 0)
+        ' the Use Food button's script: its onclick as the page reads it assigns the name to use
+        Dim onclick = WebUtility.HtmlDecode(Regex.Match(comp, "onclick='([^']*)'").Groups(1).Value)
+        P.Run(Sub() page.GetElementById("use").value = Regex.Match(onclick, "value=""(.*)""$").Groups(1).Value)
+        ProgramFixture.WaitFor(Function() P.Run(Function() P.Form.WebBrowser3.Visible AndAlso Not P.Form.WebBrowser1.Visible))
+        ' 440 * 255 / 3700 = 30.3 -> 225 = E1
+        Assert.Equal("Shepherd's pie #FFE1E1|", Options(P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser3)), "put"))
     End Sub
 
     <Fact>
