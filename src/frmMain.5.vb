@@ -57,7 +57,8 @@ Partial Friend Class frmMain
 			rs3.Update()
 			If n < 3 Then MsgBox("There was some data missing so please check this again.")
 
-		Catch
+		Catch ex As Exception
+			MsgBox(ex.Message)
 		End Try
 	End Sub
 	Private Function nutan(ByVal anum As Integer, ByVal b As Integer) As nuttype

@@ -42,6 +42,7 @@ Namespace Global.ADODB
             Using c As New SqliteCommand(sql, Db), r As SqliteDataReader = c.ExecuteReader()
                 For i As Integer = 0 To r.FieldCount - 1
                     rs.Names.Add(r.GetName(i))
+                    rs.Types.Add(r.GetFieldType(i))
                 Next
                 While r.Read()
                     Dim row(r.FieldCount - 1) As Object
@@ -65,6 +66,7 @@ Namespace Global.ADODB
 
     Public Class Recordset
         Friend Names As New List(Of String)
+        Friend Types As New List(Of Type)
         Friend Rows As New List(Of Object())
         Friend IsOpen As Boolean
         Private Position As Integer
@@ -76,6 +78,7 @@ Namespace Global.ADODB
         Public Sub Open(Source As String, ActiveConnection As Connection, CursorType As CursorTypeEnum, LockType As LockTypeEnum)
             Dim loaded As Recordset = ActiveConnection.Query(Source, True)
             Names = loaded.Names
+            Types = loaded.Types
             Rows = loaded.Rows
             Position = 0
             Table = Regex.Match(Source, "\sfrom\s+(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
@@ -112,6 +115,8 @@ Namespace Global.ADODB
                 Return Rows(Position)(index)
             End Get
             Set(value As Object)
+                ' Like ADO, a value that does not fit the field's type is refused and the field keeps its own.
+                If Types(index) IsNot GetType(String) Then CompilerServices.Conversions.ChangeType(value, Types(index))
                 Rows(Position)(index) = value
                 If Not Changed.Contains(index) Then Changed.Add(index)
             End Set

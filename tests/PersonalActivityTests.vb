@@ -51,11 +51,17 @@ Public Class PersonalActivityTests
     End Sub
 
     <Fact>
-    Public Sub LeavingPersonalWithoutAWeightAsksToCheckAndKeepsTheStoredWeight()
+    Public Sub LeavingPersonalWithoutAWeightOrWithAWrongOneSaysSoAndKeepsTheStoredWeight()
         Dim page As Object = Personal()
         P.Run(Sub() page.GetElementById("wt").value = "")
         P.Form.BeginInvoke(Sub() P.Form.mnuTab.PerformClick())
         Assert.Equal("There was some data missing so please check this again.", P.Answer("OK"))
+        Assert.Equal(Fixture, Stored())
+        ' the file's wt field takes no text: the user is told
+        page = Personal()
+        P.Run(Sub() page.GetElementById("wt").value = "70kg")
+        P.Form.BeginInvoke(Sub() P.Form.mnuTab.PerformClick())
+        Assert.Equal("Conversion from string ""70kg"" to type 'Single' is not valid.", P.Answer("OK"))
         Assert.Equal(Fixture, Stored())
     End Sub
 
