@@ -165,11 +165,13 @@ Partial Friend Class frmMain
                     SaveFileDialog1.FileName = Mid(SaveFileDialog1.FileName, 1, dotpos - 1) & ".dcd"
                 End If
                 Try
-                    ' The database is created by copying the installed dcolour.mdb template. Any
-                    ' copy error is swallowed and usethisfile is left unset.
+                    ' The database is created by copying the installed dcolour.mdb template. A copy
+                    ' error is shown and ends the program, as a file that can not be opened does.
                     FileCopy(My.Application.Info.DirectoryPath & "\dcolour.mdb", SaveFileDialog1.FileName)
                     usethisfile = SaveFileDialog1.FileName
                 Catch ex As Exception
+                    MsgBox(ex.Message)
+                    End
                 End Try
             End If
         ElseIf reply = MsgBoxResult.No Then
@@ -267,7 +269,7 @@ Partial Friend Class frmMain
         an = an & "<SELECT ID='metfound' SIZE='20' STYLE='position:absolute;top:50;left:0;width:780;height:220;font-size:12' onchange='showmet()'></SELECT>"
         ' The today list gets 96 quarter-hour slots ending in "|". Its onchange calls the page
         ' function putmet.
-        an = an & "<select id='today' size=10 style='position:absolute;top:10;left:790;width:200;height=700;font-family:courier' onchange='putmet()'>"
+        an = an & "<select id='today' size=10 style='position:absolute;top:10;left:790;width:200;height:700;font-family:courier' onchange='putmet()'>"
         For a = 0 To 23
             For b = 0 To 45 Step 15
                 Dim c As String, d As String

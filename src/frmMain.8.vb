@@ -43,7 +43,7 @@ Partial Friend Class frmMain
         ' the form.
         an &= " The program will not question your data, even if the weight entered is really unlikely, so please check this before moving on. For further information: <input type=button value='More' onclick='document.getElementById(""more2"").innerHTML=document.getElementById(""more"").innerHTML'>.</p>"
 
-        an &= "Age-sex group: <span id='actualagesex'>" & dagesex & "</span><br>Age: " & "<input id='age' type=text size=3 maxlenght=3 value=" & rs3.Fields("age").Value & "> years | Sex: <span id='sex'>" & rs3.Fields("sex").Value & "</span><br>"
+        an &= "Age-sex group: <span id='actualagesex'>" & dagesex & "</span><br>Age: " & "<input id='age' type=text size=3 maxlength=3 value=" & rs3.Fields("age").Value & "> years | Sex: <span id='sex'>" & rs3.Fields("sex").Value & "</span><br>"
         an &= "Stones:<INPUT TYPE='TEXT' SIZE=2 MAXLENGTH=2 NAME='stones'> Pounds:<INPUT TYPE='TEXT' SIZE=3 MAXLENGTH=3 NAME='pounds'><input type=button onclick='kg()' value='Calculate kg'>"
         an &= "<input id='wt' type=text size=3 maxlenght=3 value=" & rs3.Fields("wt").Value & "> kg<br>"
         an &= "Feet:<INPUT TYPE='TEXT' SIZE=1 MAXLENGTH=1 NAME='feet'> Inches:<INPUT TYPE='TEXT' SIZE=3 MAXLENGTH=3 NAME='inches'><input type=button onclick='m()' value='Calculate m'>"
