@@ -153,25 +153,22 @@ Public Class FoodsTests
         Dim comp = Compare(page, "milk", "cheddar", 2, 0)
         Assert.StartsWith("""Semi-skimmed milk"" has 12% of the amount of energy as ""Cheddar cheese"". If you want to use ""Semi-skimmed milk"" click this button: <input", comp)
         Assert.Equal(-1, P.Run(Function() page.GetElementById("put1").selectedIndex))
-        ' the Use Food button's script
-        P.Run(Sub() page.GetElementById("use").value = "Semi-skimmed milk")
-        ProgramFixture.WaitFor(Function() P.Run(Function() P.Form.WebBrowser3.Visible AndAlso Not P.Form.WebBrowser1.Visible AndAlso P.Form.mnuFifoods.Visible))
         ' 198 * 255 / 3700 = 13.6 -> 242 = F2
-        Assert.Equal("Semi-skimmed milk #FFF2F2|", Options(P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser3)), "put"))
+        Assert.Equal("Semi-skimmed milk #FFF2F2|", UseFood(page, comp))
+        ' a name with an apostrophe: 440 * 255 / 3700 = 30.3 -> 225 = E1
+        P.Click(P.Form.mnuSearch)
+        page = P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser1))
+        Assert.Equal("Shepherd's pie #FFE1E1|", UseFood(page, Compare(page, "pie", "cheddar", 0, 0)))
     End Sub
 
-    <Fact>
-    Public Sub CompareFoodsUseFoodTakesANameWithAnApostrophe()
-        P.Click(P.Form.mnuSearch)
-        Dim page = P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser1))
-        Dim comp = Compare(page, "pie", "cheddar", 0, 0)
-        ' the Use Food button's script: its onclick as the page reads it assigns the name to use
+    ''' <summary>The Use Food button's script: the name that its onclick, as the page reads it, assigns
+    ''' to use. Waits for the food window and gives its food list.</summary>
+    Private Function UseFood(page As Object, comp As String) As String
         Dim onclick = WebUtility.HtmlDecode(Regex.Match(comp, "onclick='([^']*)'").Groups(1).Value)
         P.Run(Sub() page.GetElementById("use").value = Regex.Match(onclick, "value=""(.*)""$").Groups(1).Value)
-        ProgramFixture.WaitFor(Function() P.Run(Function() P.Form.WebBrowser3.Visible AndAlso Not P.Form.WebBrowser1.Visible))
-        ' 440 * 255 / 3700 = 30.3 -> 225 = E1
-        Assert.Equal("Shepherd's pie #FFE1E1|", Options(P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser3)), "put"))
-    End Sub
+        ProgramFixture.WaitFor(Function() P.Run(Function() P.Form.WebBrowser3.Visible AndAlso Not P.Form.WebBrowser1.Visible AndAlso P.Form.mnuFifoods.Visible))
+        Return Options(P.Run(Function() ProgramFixture.Dom(P.Form.WebBrowser3)), "put")
+    End Function
 
     <Fact>
     Public Sub CompareFoodsOfEqualEnergySaysSo()
