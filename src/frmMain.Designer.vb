@@ -144,31 +144,31 @@ Partial Friend Class frmMain
         Me.mnuFifoods = New System.Windows.Forms.MenuItem
         Me.mnuSearch = New System.Windows.Forms.MenuItem
         Me.MainMenu1 = New System.Windows.Forms.MainMenu(Me.components)
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.mnuFile = New System.Windows.Forms.MenuItem
         Me.openfile = New System.Windows.Forms.MenuItem
         Me.savefile = New System.Windows.Forms.MenuItem
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuExit = New System.Windows.Forms.MenuItem
+        Me.mnuLearn = New System.Windows.Forms.MenuItem
+        Me.mnuDieting = New System.Windows.Forms.MenuItem
         Me.bookperson = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem
-        Me.MenuItem8 = New System.Windows.Forms.MenuItem
+        Me.mnuLearnAct = New System.Windows.Forms.MenuItem
+        Me.mnuLearnFoods = New System.Windows.Forms.MenuItem
+        Me.mnuComposition = New System.Windows.Forms.MenuItem
         Me.mnuPics = New System.Windows.Forms.MenuItem
-        Me.MenuItem9 = New System.Windows.Forms.MenuItem
+        Me.mnuLearnEnough = New System.Windows.Forms.MenuItem
         Me.mnuHealthy = New System.Windows.Forms.MenuItem
         Me.mnuVid = New System.Windows.Forms.MenuItem
         Me.mnuPerson = New System.Windows.Forms.MenuItem
         Me.mnuAct = New System.Windows.Forms.MenuItem
         Me.mnuFoo = New System.Windows.Forms.MenuItem
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem
+        Me.mnuOutput = New System.Windows.Forms.MenuItem
         Me.mnuMic = New System.Windows.Forms.MenuItem
         Me.mnuTab = New System.Windows.Forms.MenuItem
         Me.mnuDiary = New System.Windows.Forms.MenuItem
-        Me.MenuItem10 = New System.Windows.Forms.MenuItem
+        Me.mnuMultiple = New System.Windows.Forms.MenuItem
         Me.mnuPrint = New System.Windows.Forms.MenuItem
         Me.mnuProb = New System.Windows.Forms.MenuItem
-        Me.MenuItem11 = New System.Windows.Forms.MenuItem
+        Me.mnuHelp = New System.Windows.Forms.MenuItem
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog
@@ -859,13 +859,13 @@ Partial Friend Class frmMain
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1, Me.MenuItem3, Me.mnuPerson, Me.mnuAct, Me.mnuFoo, Me.mnuFifoods, Me.MenuItem6, Me.MenuItem11})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuLearn, Me.mnuPerson, Me.mnuAct, Me.mnuFoo, Me.mnuFifoods, Me.mnuOutput, Me.mnuHelp})
         '
-        'MenuItem1
+        'mnuFile
         '
-        Me.MenuItem1.Index = 0
-        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.openfile, Me.savefile, Me.MenuItem7})
-        Me.MenuItem1.Text = "File"
+        Me.mnuFile.Index = 0
+        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.openfile, Me.savefile, Me.mnuExit})
+        Me.mnuFile.Text = "File"
         '
         'openfile
         '
@@ -877,52 +877,52 @@ Partial Friend Class frmMain
         Me.savefile.Index = 1
         Me.savefile.Text = "Save Day File"
         '
-        'MenuItem7
+        'mnuExit
         '
-        Me.MenuItem7.Index = 2
-        Me.MenuItem7.Text = "Exit"
+        Me.mnuExit.Index = 2
+        Me.mnuExit.Text = "Exit"
         '
-        'MenuItem3
+        'mnuLearn
         '
-        Me.MenuItem3.Index = 1
-        Me.MenuItem3.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2, Me.bookperson, Me.MenuItem4, Me.MenuItem5, Me.MenuItem9, Me.mnuHealthy, Me.mnuVid})
-        Me.MenuItem3.Text = "Learn"
+        Me.mnuLearn.Index = 1
+        Me.mnuLearn.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuDieting, Me.bookperson, Me.mnuLearnAct, Me.mnuLearnFoods, Me.mnuLearnEnough, Me.mnuHealthy, Me.mnuVid})
+        Me.mnuLearn.Text = "Learn"
         '
-        'MenuItem2
+        'mnuDieting
         '
-        Me.MenuItem2.Index = 0
-        Me.MenuItem2.Text = "Dieting"
+        Me.mnuDieting.Index = 0
+        Me.mnuDieting.Text = "Dieting"
         '
         'bookperson
         '
         Me.bookperson.Index = 1
         Me.bookperson.Text = "Personal"
         '
-        'MenuItem4
+        'mnuLearnAct
         '
-        Me.MenuItem4.Index = 2
-        Me.MenuItem4.Text = "Activity"
+        Me.mnuLearnAct.Index = 2
+        Me.mnuLearnAct.Text = "Activity"
         '
-        'MenuItem5
+        'mnuLearnFoods
         '
-        Me.MenuItem5.Index = 3
-        Me.MenuItem5.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem8, Me.mnuPics})
-        Me.MenuItem5.Text = "Foods"
+        Me.mnuLearnFoods.Index = 3
+        Me.mnuLearnFoods.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuComposition, Me.mnuPics})
+        Me.mnuLearnFoods.Text = "Foods"
         '
-        'MenuItem8
+        'mnuComposition
         '
-        Me.MenuItem8.Index = 0
-        Me.MenuItem8.Text = "Composition"
+        Me.mnuComposition.Index = 0
+        Me.mnuComposition.Text = "Composition"
         '
         'mnuPics
         '
         Me.mnuPics.Index = 1
         Me.mnuPics.Text = "Portions"
         '
-        'MenuItem9
+        'mnuLearnEnough
         '
-        Me.MenuItem9.Index = 4
-        Me.MenuItem9.Text = "Enough?"
+        Me.mnuLearnEnough.Index = 4
+        Me.mnuLearnEnough.Text = "Enough?"
         '
         'mnuHealthy
         '
@@ -949,11 +949,11 @@ Partial Friend Class frmMain
         Me.mnuFoo.Index = 4
         Me.mnuFoo.Text = "Foods"
         '
-        'MenuItem6
+        'mnuOutput
         '
-        Me.MenuItem6.Index = 6
-        Me.MenuItem6.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuMic, Me.mnuTab, Me.mnuDiary, Me.MenuItem10, Me.mnuPrint, Me.mnuProb})
-        Me.MenuItem6.Text = "Output"
+        Me.mnuOutput.Index = 6
+        Me.mnuOutput.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuMic, Me.mnuTab, Me.mnuDiary, Me.mnuMultiple, Me.mnuPrint, Me.mnuProb})
+        Me.mnuOutput.Text = "Output"
         '
         'mnuMic
         '
@@ -970,10 +970,10 @@ Partial Friend Class frmMain
         Me.mnuDiary.Index = 2
         Me.mnuDiary.Text = "Diary"
         '
-        'MenuItem10
+        'mnuMultiple
         '
-        Me.MenuItem10.Index = 3
-        Me.MenuItem10.Text = "Multiple Day Files"
+        Me.mnuMultiple.Index = 3
+        Me.mnuMultiple.Text = "Multiple Day Files"
         '
         'mnuPrint
         '
@@ -985,10 +985,10 @@ Partial Friend Class frmMain
         Me.mnuProb.Index = 5
         Me.mnuProb.Text = "Printing problems"
         '
-        'MenuItem11
+        'mnuHelp
         '
-        Me.MenuItem11.Index = 7
-        Me.MenuItem11.Text = "Help"
+        Me.mnuHelp.Index = 7
+        Me.mnuHelp.Text = "Help"
         '
         'WebBrowser1
         '

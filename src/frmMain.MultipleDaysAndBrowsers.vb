@@ -19,33 +19,33 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' End stops the whole program at once, so form closing events do not run.
     ''' </summary>
-    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         End
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub mnuDieting_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDieting.Click
         ' The "book" mode makes DocumentCompleted leave the static page as loaded instead of
         ' overwriting its body with an.
         dowhat = "book"
         WebBrowser1.Navigate(My.Application.Info.DirectoryPath & "\dieting.htm")
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+    Private Sub mnuLearnAct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLearnAct.Click
         dowhat = "book"
         WebBrowser1.Navigate(My.Application.Info.DirectoryPath & "\activity.htm")
     End Sub
 
-    Private Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
+    Private Sub mnuComposition_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuComposition.Click
         dowhat = "book"
         WebBrowser1.Navigate(My.Application.Info.DirectoryPath & "\composition.htm")
     End Sub
 
-    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
+    Private Sub mnuLearnEnough_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLearnEnough.Click
         dowhat = "book"
         WebBrowser1.Navigate(My.Application.Info.DirectoryPath & "\enough.htm")
     End Sub
 
-    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
+    Private Sub mnuMultiple_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultiple.Click
         Dim s, st, foo As String, y As nuttype, p As Integer, cw As Single, x, t As Single, y3 As Single, nut(46) As Integer
         MsgBox("When shown the open file dialog, select all those you wish to include in the analysis.")
         OpenFileDialog1.FileName = ""
@@ -313,7 +313,7 @@ Partial Friend Class frmMain
     ''' Builds static help HTML into an. It uses the same dcolour.htm injection path as the table
     ''' output.
     ''' </summary>
-    Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
+    Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
         'This is the help menu
         an = "<TABLE CELLSPACING=0 WIDTH=60% ALIGN=CENTER STYLE='border:2 solid GreenYellow;font-size:20;background-color:CornSilk;padding:2;font-family:verdana'><TR ALIGN=CENTER STYLE='background-color:GreenYellow;font-size:30'><TD><U>Help</U></TD></TR>"
         an += "<tr><td>Please learn about dieting and how to use the program from the Learn menu."

@@ -167,7 +167,7 @@ Partial Friend Class frmMain
     Friend WithEvents mnuProb As System.Windows.Forms.MenuItem
     Friend WithEvents mnuVid As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSearch As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
     ''' <summary>
     ''' openfile and savefile are menu entries; the dialogs below return a DialogResult, and the
     ''' chosen path can be read only after the user confirms.
@@ -179,19 +179,19 @@ Partial Friend Class frmMain
     ''' </summary>
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLearn As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLearnAct As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLearnFoods As System.Windows.Forms.MenuItem
     Friend WithEvents bookperson As System.Windows.Forms.MenuItem
     Friend WithEvents mnuHealthy As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOutput As System.Windows.Forms.MenuItem
     Friend WithEvents mnuDiary As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDieting As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuComposition As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLearnEnough As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuMultiple As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
     ''' <summary>
     ''' Being Shared, this single reference is common to every frmMain instance, and it stays
     ''' Nothing until the constructor registers one.

@@ -13,8 +13,8 @@ Public Class LearnHelpTests
     <Fact>
     Public Sub LearnMenuShowsEachTopicsPage()
         Dim pages As New Dictionary(Of MenuItem, String) From {
-            {P.Form.MenuItem2, "<h1>Dieting"}, {P.Form.bookperson, "<h1>Personal Data"}, {P.Form.MenuItem4, "<h1>Activity"},
-            {P.Form.MenuItem8, "<h1>Food Composition"}, {P.Form.MenuItem9, "<h1>Enough?"}, {P.Form.mnuHealthy, "<h1>Healthy Eating"}}
+            {P.Form.mnuDieting, "<h1>Dieting"}, {P.Form.bookperson, "<h1>Personal Data"}, {P.Form.mnuLearnAct, "<h1>Activity"},
+            {P.Form.mnuComposition, "<h1>Food Composition"}, {P.Form.mnuLearnEnough, "<h1>Enough?"}, {P.Form.mnuHealthy, "<h1>Healthy Eating"}}
         For Each page In pages
             P.Click(page.Key)
             ProgramFixture.WaitFor(Function() P.Run(Function() ProgramFixture.Text(P.Form.WebBrowser1).Contains(page.Value)))
@@ -30,7 +30,7 @@ Public Class LearnHelpTests
         Assert.Contains("<img src='" & ProgramFixture.Bin & "\portions.jpg'>", page)
         Assert.True(File.Exists(Path.Combine(ProgramFixture.Bin, "portions.jpg")))
         Assert.False(P.Run(Function() P.Form.mnuPrint.Visible))
-        P.Click(P.Form.MenuItem11)
+        P.Click(P.Form.mnuHelp)
         Assert.True(P.Run(Function() P.Form.mnuPrint.Visible))
     End Sub
 
@@ -57,7 +57,7 @@ Public Class LearnHelpTests
 
     <Fact>
     Public Sub HelpShowsTheHelpPage()
-        P.Click(P.Form.MenuItem11)
+        P.Click(P.Form.mnuHelp)
         Dim page As String = P.Run(Function() ProgramFixture.Text(P.Form.WebBrowser1))
         Assert.Contains("<u>Help</u>", page)
         Assert.Contains("<li>Enter your details from the Personal menu</li>", page)

@@ -93,7 +93,7 @@ Public Class OutputTests
     <Fact> Public Sub MultipleDayFilesAverageTheBalanceEnoughAndTable()
         Dim a = DayFile("a.dbc", "Sleeping", "0.9", "1", "Bran flakes, fortified", "45", "Semi-skimmed milk", "200", "-1", "-1", "-1", "-1", "-1")
         Dim b = DayFile("b.dbc", "Office work", "1.5", "-1", "-1", "0", "Fish fingers, grilled", "84", "-1", "0", "Shepherd's pie", "250", "-1")
-        P.Form.BeginInvoke(Sub() P.Form.MenuItem10.PerformClick())
+        P.Form.BeginInvoke(Sub() P.Form.mnuMultiple.PerformClick())
         Assert.StartsWith("When shown the open file dialog, select all", P.Answer("OK"))
         P.Dialog("Open Day File", """" & a & """ """ & b & """") ' the Mono dialog takes several names quoted
         Dim html = ProgramFixture.WaitFor(Function() P.Run(Function() If(ProgramFixture.Text(P.Form.WebBrowser1).Contains("Averages/Day"), ProgramFixture.Text(P.Form.WebBrowser1), Nothing)))
@@ -110,7 +110,7 @@ Public Class OutputTests
         Assert.Contains("<td>8<br><font color=red>2N</font></td>", html) ' carotene 16/2; N counted over both files
         ' alcohol at 29 kJ/g: Red wine 125 g, 12 g of 356.25 kJ (85 kcal) = 97.7 %E
         Dim c = DayFile("c.dbc", "Sleeping", "0.9", "0", "Red wine", "125", "-1", "-1", "-1", "-1", "-1")
-        P.Form.BeginInvoke(Sub() P.Form.MenuItem10.PerformClick())
+        P.Form.BeginInvoke(Sub() P.Form.mnuMultiple.PerformClick())
         P.Answer("OK")
         P.Dialog("Open Day File", c)
         html = ProgramFixture.WaitFor(Function() P.Run(Function() If(ProgramFixture.Text(P.Form.WebBrowser1).Contains("Energy Intake (kcal): 85<"), ProgramFixture.Text(P.Form.WebBrowser1), Nothing)))
