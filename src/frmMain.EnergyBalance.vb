@@ -8,11 +8,11 @@ Partial Friend Class frmMain
     ''' weekly change, a weight estimate and a coloured BMI into the page that dowhat selects.
     ''' </summary>
     Private Sub dobalance()
-        Dim br(6) As String
+        Dim mealid(6) As String
         ' Holds the prefixes of the six food list IDs, with index 0 unused; each prefix plus "2"
         ' names that list's amount list.
-        br(1) = "br" : br(2) = "as" : br(3) = "lu"
-        br(4) = "ps" : br(5) = "em" : br(6) = "es"
+        mealid(1) = "br" : mealid(2) = "as" : mealid(3) = "lu"
+        mealid(4) = "ps" : mealid(5) = "em" : mealid(6) = "es"
         For a = 1 To 46
             tot(a) = 0
         Next a
@@ -23,23 +23,23 @@ Partial Friend Class frmMain
             tottot = tottot + Val(WebBrowser2.Document.DomDocument.GetElementById("metfigdo").options(a).text)
         Next a
         For a = 1 To 6
-            For c = 0 To WebBrowser3.Document.DomDocument.GetElementById(br(a)).options.length - 1
+            For c = 0 To WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options.length - 1
                 ' Doubling apostrophes keeps a food name that contains one inside the SQL string
                 ' literal, so it still matches.
-                cmd.CommandText = "select anum from foods where fname='" & Replace(WebBrowser3.Document.DomDocument.GetElementById(br(a)).options(c).text, "'", "''") & "'"
+                cmd.CommandText = "select anum from foods where fname='" & Replace(WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options(c).text, "'", "''") & "'"
                 rs.Close()
                 rs = cmd.Execute()
                 b = 24
                 ' The amount at the same position c in the paired list scales the food's value
                 ' after dividing by 100, so an amount of 150 adds 1.5 times the value.
-                tot(b) = tot(b) + nutan(rs.Fields("anum").Value, b).nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(br(a) & "2").options(c).text) / 100
+                tot(b) = tot(b) + nutan(rs.Fields("anum").Value, b).nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(mealid(a) & "2").options(c).text) / 100
             Next c
         Next a
-        Dim perday As Single
+        Dim predwt As Single
         ' Uses the raw activity sum before it is rescaled below. With a sum of 144 and an intake
         ' of 2000, this gives 55.56, shown as 56 kg and 122 lb. It equals the stored weight
         ' exactly when intake matches expenditure.
-        perday = tot(24) * 4 / tottot
+        predwt = tot(24) * 4 / tottot
         cmd.CommandText = "select wt from person"
         rs.Close()
         rs = cmd.Execute()
@@ -92,9 +92,9 @@ Partial Friend Class frmMain
             End If
         End If
         If dowhat = "foods" Then
-            WebBrowser3.Document.DomDocument.GetElementById("pred").InnerHtml = Math.Round(perday, 0) & " kg" & "<br>" & "(" & Math.Round(perday / 0.4536, 0) & " lb)"
+            WebBrowser3.Document.DomDocument.GetElementById("pred").InnerHtml = Math.Round(predwt, 0) & " kg" & "<br>" & "(" & Math.Round(predwt / 0.4536, 0) & " lb)"
         Else
-            WebBrowser2.Document.DomDocument.GetElementById("pred").InnerHtml = Math.Round(perday, 0) & " kg" & "<br>" & "(" & Math.Round(perday / 0.4536, 0) & " lb)"
+            WebBrowser2.Document.DomDocument.GetElementById("pred").InnerHtml = Math.Round(predwt, 0) & " kg" & "<br>" & "(" & Math.Round(predwt / 0.4536, 0) & " lb)"
         End If
         Dim ht As Single
         cmd.CommandText = "select ht from person"
@@ -104,13 +104,13 @@ Partial Friend Class frmMain
         If dowhat = "foods" Then
             ' Divides the weight estimate, not the stored weight, by the square of the stored
             ' height.
-            WebBrowser3.Document.DomDocument.GetElementById("bmi").InnerHtml = Math.Round(perday / ht ^ 2, 2)
+            WebBrowser3.Document.DomDocument.GetElementById("bmi").InnerHtml = Math.Round(predwt / ht ^ 2, 2)
         Else
-            WebBrowser2.Document.DomDocument.GetElementById("bmi").InnerHtml = Math.Round(perday / ht ^ 2, 2)
+            WebBrowser2.Document.DomDocument.GetElementById("bmi").InnerHtml = Math.Round(predwt / ht ^ 2, 2)
         End If
         Dim bmi As Double
         ' Rounds the same way as the displayed value, so the colour band matches the number shown.
-        bmi = Math.Round(perday / ht ^ 2, 2)
+        bmi = Math.Round(predwt / ht ^ 2, 2)
         ' Under 18 is red, under 20 pink, under 25.01 green, up to 29.99 pink and above 29.99 red.
         If bmi < 18 Then
             If dowhat = "foods" Then

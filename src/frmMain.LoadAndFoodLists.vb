@@ -12,20 +12,20 @@ Partial Friend Class frmMain
         cmd.CommandText = "Select anum,code,fname,portion,foods.group,kj from foods,typfoods where foods.group=typfoods.group and gnam='" & Replace(sender.text, "'", "''") & "' order by kj"
         rs.Close()
         rs = cmd.Execute
-        Dim k As Single, L As Integer, M As String
+        Dim intensity As Single, channel As Integer, hexValue As String
         Do While Not rs.EOF
             ' kJ is scaled to 0..255 against drv(1). The result sets the green and blue channels
             ' while red stays FF, so more energy gives a deeper red.
-            k = (rs.Fields("kj").Value * 255) / drv(1)
-            L = 255 - Int(k)
+            intensity = (rs.Fields("kj").Value * 255) / drv(1)
+            channel = 255 - Int(intensity)
             ' Foods above drv(1) would give a negative channel, so it is clamped to 0, which is
             ' pure red #FF0000.
-            If L < 0 Then L = 0
-            M = Hex(L)
+            If channel < 0 Then channel = 0
+            hexValue = Hex(channel)
             ' Hex gives one digit below 16, so it is padded. For example, 10 becomes "0A", giving
             ' a valid six-digit colour.
-            If Len(M) = 1 Then M = "0" & M
-            an = an & "<option style=""background-color:#FF" & M & M & """>" & rs.Fields("fname").Value & "</option>"
+            If Len(hexValue) = 1 Then hexValue = "0" & hexValue
+            an = an & "<option style=""background-color:#FF" & hexValue & hexValue & """>" & rs.Fields("fname").Value & "</option>"
             rs.MoveNext()
         Loop
         an = an & "</select>"
@@ -47,16 +47,16 @@ Partial Friend Class frmMain
         cmd.CommandText = "Select anum,code,fname,portion,kj from foods where brief='" & Replace(partword2, "'", "''") & "' order by kj"
         rs.Close()
         rs = cmd.Execute
-        Dim k As Single, L As Integer, M As String
+        Dim intensity As Single, channel As Integer, hexValue As String
         Do While Not rs.EOF
             ' Example: kj 370 gives 370*255/3700 = 25.5. Int gives 25, and 255-25 = 230 is "E6",
             ' so the colour is #FFE6E6, a pale pink. A kj of 0 gives FF, which is white.
-            k = (rs.Fields("kj").Value * 255) / 3700
-            L = 255 - Int(k)
-            If L < 0 Then L = 0
-            M = Hex(L)
-            If Len(M) = 1 Then M = "0" & M
-            an = an & "<option style=""background-color:#FF" & M & M & """>" & rs.Fields("fname").Value & "</option>"
+            intensity = (rs.Fields("kj").Value * 255) / 3700
+            channel = 255 - Int(intensity)
+            If channel < 0 Then channel = 0
+            hexValue = Hex(channel)
+            If Len(hexValue) = 1 Then hexValue = "0" & hexValue
+            an = an & "<option style=""background-color:#FF" & hexValue & hexValue & """>" & rs.Fields("fname").Value & "</option>"
             rs.MoveNext()
         Loop
         an = an & "</select>"
@@ -76,14 +76,14 @@ Partial Friend Class frmMain
         End If
         rs.Close()
         rs = cmd.Execute
-        Dim k As Single, L As Integer, M As String
+        Dim intensity As Single, channel As Integer, hexValue As String
         Do While Not rs.EOF
-            k = (rs.Fields("kj").Value * 255) / 3700
-            L = 255 - Int(k)
-            If L < 0 Then L = 0
-            M = Hex(L)
-            If Len(M) = 1 Then M = "0" & M
-            an = an & "<option style=""background-color:#FF" & M & M & """>" & rs.Fields("fname").Value & "</option>"
+            intensity = (rs.Fields("kj").Value * 255) / 3700
+            channel = 255 - Int(intensity)
+            If channel < 0 Then channel = 0
+            hexValue = Hex(channel)
+            If Len(hexValue) = 1 Then hexValue = "0" & hexValue
+            an = an & "<option style=""background-color:#FF" & hexValue & hexValue & """>" & rs.Fields("fname").Value & "</option>"
             rs.MoveNext()
         Loop
         an = an & "</select>"
@@ -105,14 +105,14 @@ Partial Friend Class frmMain
         cmd.CommandText = "Select anum,code,fname,portion,foods.group,kj from foods where fname like '%" & Replace(partword, "'", "''") & "%' order by kj"
         rs.Close()
         rs = cmd.Execute
-        Dim k As Single, L As Integer, M As String
+        Dim intensity As Single, channel As Integer, hexValue As String
         Do While Not rs.EOF
-            k = (rs.Fields("kj").Value * 255) / 3700
-            L = 255 - Int(k)
-            If L < 0 Then L = 0
-            M = Hex(L)
-            If Len(M) = 1 Then M = "0" & M
-            an = an & "<option style=""background-color:#FF" & M & M & """>" & rs.Fields("fname").Value & "</option>"
+            intensity = (rs.Fields("kj").Value * 255) / 3700
+            channel = 255 - Int(intensity)
+            If channel < 0 Then channel = 0
+            hexValue = Hex(channel)
+            If Len(hexValue) = 1 Then hexValue = "0" & hexValue
+            an = an & "<option style=""background-color:#FF" & hexValue & hexValue & """>" & rs.Fields("fname").Value & "</option>"
             rs.MoveNext()
         Loop
         an = an & "</select>"
@@ -123,14 +123,14 @@ Partial Friend Class frmMain
         cmd.CommandText = "Select anum,code,fname,portion,foods.group,kj from foods where fname like '%" & Replace(partword2, "'", "''") & "%' order by kj"
         rs.Close()
         rs = cmd.Execute
-        Dim k As Single, L As Integer, M As String
+        Dim intensity As Single, channel As Integer, hexValue As String
         Do While Not rs.EOF
-            k = (rs.Fields("kj").Value * 255) / 3700
-            L = 255 - Int(k)
-            If L < 0 Then L = 0
-            M = Hex(L)
-            If Len(M) = 1 Then M = "0" & M
-            an = an & "<option style=""background-color:#FF" & M & M & """>" & rs.Fields("fname").Value & "</option>"
+            intensity = (rs.Fields("kj").Value * 255) / 3700
+            channel = 255 - Int(intensity)
+            If channel < 0 Then channel = 0
+            hexValue = Hex(channel)
+            If Len(hexValue) = 1 Then hexValue = "0" & hexValue
+            an = an & "<option style=""background-color:#FF" & hexValue & hexValue & """>" & rs.Fields("fname").Value & "</option>"
             rs.MoveNext()
         Loop
         an = an & "</select>"
@@ -272,18 +272,18 @@ Partial Friend Class frmMain
         an = an & "<select id='today' size=10 style='position:absolute;top:10;left:790;width:200;height:700;font-family:courier' onchange='putmet()'>"
         For a = 0 To 23
             For b = 0 To 45 Step 15
-                Dim c As String, d As String
+                Dim hh As String, mm As String
                 ' Str puts a leading space before positive numbers, which LTrim drops; hours
                 ' below 10 get a leading zero. For example, Str(7) is " 7", which becomes "07".
-                c = LTrim(Str(a))
+                hh = LTrim(Str(a))
                 If a < 10 Then
-                    c = "0" & c
+                    hh = "0" & hh
                 End If
                 ' For minutes, Str(15) is " 15", so Mid from position 2 gives "15". Str(0) gives
                 ' only "0", hence the "00" override.
-                d = Mid(Str(b), 2, 2)
-                If b = 0 Then d = "00"
-                an = an & "<option>" & c & ":" & d & "|</option>"
+                mm = Mid(Str(b), 2, 2)
+                If b = 0 Then mm = "00"
+                an = an & "<option>" & hh & ":" & mm & "|</option>"
             Next
         Next
         an = an & "</select>"

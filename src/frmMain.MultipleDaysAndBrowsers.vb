@@ -46,7 +46,7 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub mnuMultiple_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultiple.Click
-        Dim s, st, foo As String, y As nuttype, p As Integer, cw As Single, x, t As Single, y3 As Single, nut(46) As Integer
+        Dim s, st, foo As String, nutrec As nuttype, p As Integer, predwt As Single, x, t As Single, ratio As Single, miss(46) As Integer
         MsgBox("When shown the open file dialog, select all those you wish to include in the analysis.")
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.Filter = "Day files (*.dbc)|*.dbc"
@@ -59,7 +59,7 @@ Partial Friend Class frmMain
             ' Index 0 is cleared too, but averaging and display only use 1 to 46.
             For a = 0 To 46
                 tot(a) = 0 'clear totals for nutrients
-                nut(a) = 0
+                miss(a) = 0
             Next a
             ' Each file is read in a fixed order. First come 96 value pairs, whose second field is
             ' summed into t. Then come six groups, each a count followed by food/portion pairs. A
@@ -86,11 +86,11 @@ Partial Friend Class frmMain
                         rs.Close()
                         rs = cmd.Execute
                         For p = 1 To 46
-                            y = nutan(rs.Fields("anum").Value, p)
-                            If y.warn = "N" Then nut(p) += 1
+                            nutrec = nutan(rs.Fields("anum").Value, p)
+                            If nutrec.warn = "N" Then miss(p) += 1
                             ' Each food adds nutr × portion / 100. For example, nutr 12 with
                             ' portion 150 adds 18 to tot(p).
-                            tot(p) = CSng(tot(p) + ((y.nutr * Val(foo)) / 100))
+                            tot(p) = CSng(tot(p) + ((nutrec.nutr * Val(foo)) / 100))
                         Next p
                     Next a
                 Next c
@@ -109,8 +109,8 @@ Partial Friend Class frmMain
                 tot(a) /= OpenFileDialog1.FileNames.Length
             Next a
             'Get bmr 
-            cw = (tot(24) * 4) / t
-            ' cw is computed from the averaged tot(24) before t is rescaled by the stored weight.
+            predwt = (tot(24) * 4) / t
+            ' predwt is computed from the averaged tot(24) before t is rescaled by the stored weight.
             ' Predicted weight therefore uses the unscaled t, while the expenditure shown uses the
             ' scaled one.
             cmd.CommandText = "select wt from person"
@@ -151,15 +151,15 @@ Partial Friend Class frmMain
             End If
             an += "</td><td style='border:2 solid GreenYellow'>Predicted weight: "
             'Convert to kgs
-            an = an & CStr(Math.Round(cw, 0)) & " kg (" & CStr(Math.Round(cw / 0.4536, 0)) & " lb)</td><td style='border:2 solid GreenYellow;background-color:"
+            an = an & CStr(Math.Round(predwt, 0)) & " kg (" & CStr(Math.Round(predwt / 0.4536, 0)) & " lb)</td><td style='border:2 solid GreenYellow;background-color:"
             cmd.CommandText = "select ht from person"
             rs.Close()
             rs = cmd.Execute
             x = CSng(rs.Fields("ht").Value)
-            ' The BMI is cw divided by the square of ht. For cw 70 and ht 1.75, that is 70/3.0625
-            ' = 22.86, which falls in the "green" band. The same expression is recomputed for the
+            ' The BMI is predwt divided by the square of ht. For predwt 70 and ht 1.75, that is
+            ' 70/3.0625 = 22.86, which falls in the "green" band. The same expression is recomputed for the
             ' displayed value.
-            Select Case Math.Round(cw / (x ^ 2), 2)
+            Select Case Math.Round(predwt / (x ^ 2), 2)
                 Case Is < 18
                     an += "red"
                 Case Is < 20
@@ -172,7 +172,7 @@ Partial Friend Class frmMain
                     an += "red"
             End Select
             an += "'>Predicted BMI: "
-            an += CStr(Math.Round(cw / (x ^ 2), 2))
+            an += CStr(Math.Round(predwt / (x ^ 2), 2))
             an += "</td></tr></table><p></p>"
             ' Index b of ord (1 to 14) gives the nutrient number shown in column b. The order
             ' matches the DF…Zn header row built below, so both must change together.
@@ -199,8 +199,8 @@ Partial Friend Class frmMain
                 ' dividing by zero.
                 If drv(ord(b)) > 0 Then
                     'Convert rainbow value to RGB hex number for color
-                    y3 = tot(ord(b)) * 255 / drv(ord(b))
-                    p = CInt(255 - Int(y3))
+                    ratio = tot(ord(b)) * 255 / drv(ord(b))
+                    p = CInt(255 - Int(ratio))
                     If p < 0 Then p = 0 'force minimum value to zero
                     st = Hex(p)
                     ' Hex drops leading zeros, so single digits are padded to keep the colour six
@@ -293,7 +293,7 @@ Partial Friend Class frmMain
                     End If
                     ' This is the count of foods flagged "N" for this nutrient across all files
                     ' read, not a per-day average.
-                    If nut(nun(b)) > 0 Then an += "<br><font color=red>" & CStr(nut(nun(b))) & "N</font>"
+                    If miss(nun(b)) > 0 Then an += "<br><font color=red>" & CStr(miss(nun(b))) & "N</font>"
                     an += "</TD>"
                 Next b
                 an += "</TR>"
@@ -364,7 +364,7 @@ Partial Friend Class frmMain
     ''' loaded only after all 96 slots are done.
     ''' </summary>
     Private Sub WebBrowser2_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser2.DocumentCompleted
-        Dim x As Single, y As String
+        Dim opcolor As Single, rgbval As String
         WebBrowser2.Document.DomDocument.Body.InnerHtml = an
         'Add captions to popups
         WebBrowser2.Document.DomDocument.GetElementById("metactdo").length = 96
@@ -375,14 +375,14 @@ Partial Friend Class frmMain
             rs.Close()
             rs = cmd.Execute
             ' The met value is mapped onto a green shade #xxFFxx. Met 9 gives 127.5, then Int
-            ' gives 127, so x = 128, giving hex 80 and colour #80FF80. Higher met values give a
+            ' gives 127, so opcolor = 128, giving hex 80 and colour #80FF80. Higher met values give a
             ' deeper green.
-            x = CSng(rs.Fields("met").Value * 255 / 18)
-            x = 255 - Int(x)
-            y = Hex(x)
-            If Len(y) = 1 Then y = "0" & y
-            y = "#" & y & "FF" & y
-            WebBrowser2.Document.DomDocument.GetElementById("today").options(a).style.backgroundColor = y
+            opcolor = CSng(rs.Fields("met").Value * 255 / 18)
+            opcolor = 255 - Int(opcolor)
+            rgbval = Hex(opcolor)
+            If Len(rgbval) = 1 Then rgbval = "0" & rgbval
+            rgbval = "#" & rgbval & "FF" & rgbval
+            WebBrowser2.Document.DomDocument.GetElementById("today").options(a).style.backgroundColor = rgbval
             ' The first six characters of the existing option text are kept. The first 16
             ' characters of the activity name are appended after them.
             WebBrowser2.Document.DomDocument.GetElementById("today").options(a).text = Mid(WebBrowser2.Document.DomDocument.GetElementById("today").options(a).text, 1, 6) & Mid(CStr(rs.Fields("activity").Value), 1, 16)

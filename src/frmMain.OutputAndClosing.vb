@@ -6,28 +6,28 @@ Partial Friend Class frmMain
     Private Sub mnuMic_click(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles mnuMic.Click
 
-        ' The local nun declared below shadows the field, so this chart uses its own 14 columns
-        ' and leaves the field's mapping for the totals table untouched.
+        ' The chart uses its own 14 columns in the local ord and leaves nun, the field's mapping
+        ' for the totals table, untouched.
         If dowhat = "person" Then doperson()
         ' Index 0 is a placeholder so the loops can run from 1 to 6. Each id names a select list
         ' of food names, and the same id with "2" appended names the matching list of weights.
-        Dim fn() As String = {"", "br", "as", "lu", "ps", "em", "es"}
+        Dim mealid() As String = {"", "br", "as", "lu", "ps", "em", "es"}
         Dim ratio As Single
-        Dim nut1 As Int32
+        Dim channel As Int32
         Dim hx As String
-        Dim nuttype As nuttype
+        Dim nutrec As nuttype
         Dim dis As String
-        ' Column b of the chart shows nutrient nun(b), in the header's order. For example, the DF
+        ' Column b of the chart shows nutrient ord(b), in the header's order. For example, the DF
         ' column reads tot(5) and drv(5).
-        Dim nun(14) As Int32
-        nun(1) = 5 : nun(2) = 12 : nun(3) = 7 : nun(4) = 8 : nun(5) = 9
-        nun(6) = 10 : nun(7) = 21 : nun(8) = 11 : nun(9) = 13 : nun(10) = 15
-        nun(11) = 16 : nun(12) = 18 : nun(13) = 14 : nun(14) = 19
+        Dim ord(14) As Int32
+        ord(1) = 5 : ord(2) = 12 : ord(3) = 7 : ord(4) = 8 : ord(5) = 9
+        ord(6) = 10 : ord(7) = 21 : ord(8) = 11 : ord(9) = 13 : ord(10) = 15
+        ord(11) = 16 : ord(12) = 18 : ord(13) = 14 : ord(14) = 19
 
         ' Only the 14 charted entries of tot are reset; the other totals keep their previous
         ' values.
         For a = 1 To 14
-            tot(nun(a)) = 0
+            tot(ord(a)) = 0
         Next
 
         an = "<TABLE CELLSPACING=1 WIDTH=93% ALIGN=left STYLE='border:2 solid GreenYellow;font-size:14;background-color:CornSilk;padding:2'>"
@@ -50,45 +50,45 @@ Partial Friend Class frmMain
             "<TD>Zn</TD></TR>"
 
         For a = 1 To 6
-            For c = 0 To WebBrowser3.Document.DomDocument.GetElementById(fn(a)).options.length - 1
+            For c = 0 To WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options.length - 1
                 cmd.CommandText = _
                     "select anum from foods where fname='" & _
-                    Replace(WebBrowser3.Document.DomDocument.GetElementById(fn(a)).options(c).text, "'", "''") & _
+                    Replace(WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options(c).text, "'", "''") & _
                     "'"
                 ' Embedded single quotes in the food name were doubled above, so the name stays a
                 ' single SQL string literal.
                 rs.Close()
                 rs = cmd.Execute()
                 an = an & "<tr><td>" & _
-                    WebBrowser3.Document.DomDocument.GetElementById(fn(a)).options(c).text & _
+                    WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options(c).text & _
                     "</td>"
                 ' Weights are read at the same index c as the names, so both lists must have equal
                 ' length and matching order.
                 an = an & "<td>" & _
-                    WebBrowser3.Document.DomDocument.GetElementById(fn(a) & "2").options(c).text & _
+                    WebBrowser3.Document.DomDocument.GetElementById(mealid(a) & "2").options(c).text & _
                     "</td>"
 
                 For b = 1 To 14
-                    nuttype = nutan(rs.Fields("anum").Value, nun(b))
+                    nutrec = nutan(rs.Fields("anum").Value, ord(b))
                     ' Scales the nutrient value by weight/100. A value of 20 with a weight of 150
                     ' becomes 30, and this scaled value is added to the total.
-                    nuttype.nutr = nuttype.nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(fn(a) & "2").options(c).text) / 100
-                    tot(nun(b)) = tot(nun(b)) + nuttype.nutr
+                    nutrec.nutr = nutrec.nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(mealid(a) & "2").options(c).text) / 100
+                    tot(ord(b)) = tot(ord(b)) + nutrec.nutr
                     ' A warn value of "N" paints the cell solid red. Note that the scaled amount
                     ' is still added to the total above.
-                    If nuttype.warn <> "N" Then
-                        If drv(nun(b)) > 0 Then
+                    If nutrec.warn <> "N" Then
+                        If drv(ord(b)) > 0 Then
                             ' The shade runs from white towards blue as intake approaches the
                             ' reference. With nutr 5 and drv 10, ratio is 127.5 and Int gives 127,
-                            ' so nut1 is 128 and the colour is #8080FF. Anything at or above the
-                            ' reference gives a negative nut1, which is clamped to 0 for pure blue
+                            ' so channel is 128 and the colour is #8080FF. Anything at or above the
+                            ' reference gives a negative channel, which is clamped to 0 for pure blue
                             ' #0000FF.
-                            ratio = nuttype.nutr * 255 / drv(nun(b))
-                            nut1 = 255 - Int(ratio)
-                            If nut1 < 0 Then nut1 = 0
+                            ratio = nutrec.nutr * 255 / drv(ord(b))
+                            channel = 255 - Int(ratio)
+                            If channel < 0 Then channel = 0
                             ' Hex drops leading zeros, so values below 16 are padded to keep
                             ' six-digit colours, for example 5 becomes "05".
-                            hx = Hex(nut1)
+                            hx = Hex(channel)
                             If Len(hx) = 1 Then hx = "0" & hx
                             an = an & "<td style='width:14;background-color:" & _
                                 "#" & hx & hx & "FF'></td>"
@@ -106,11 +106,11 @@ Partial Friend Class frmMain
         ' reach 255, giving "00" and the square-root sign as a mark.
         an = an & "<tr><td>Totals</td><td></td>"
         For b = 1 To 14
-            If drv(nun(b)) > 0 Then
-                ratio = tot(nun(b)) * 255 / drv(nun(b))
-                nut1 = 255 - Int(ratio)
-                If nut1 < 0 Then nut1 = 0
-                hx = Hex(nut1)
+            If drv(ord(b)) > 0 Then
+                ratio = tot(ord(b)) * 255 / drv(ord(b))
+                channel = 255 - Int(ratio)
+                If channel < 0 Then channel = 0
+                hx = Hex(channel)
                 If Len(hx) = 1 Then hx = "0" & hx
                 If hx = "00" Then
                     dis = "<b> &#8730; </b>"
@@ -133,10 +133,10 @@ Partial Friend Class frmMain
 
         an = an & "</TABLE>"
         ' Draws the 47-step legend strip, from 00 (full blue, top) to FF (white, bottom) in
-        ' 14-pixel steps. With a = 23, nut1 = Int(127.5) = 127, giving #7F7FFF.
+        ' 14-pixel steps. With a = 23, channel = Int(127.5) = 127, giving #7F7FFF.
         For a = 0 To 46
-            nut1 = Int(255 * a / 46)
-            hx = Hex(nut1)
+            channel = Int(255 * a / 46)
+            hx = Hex(channel)
             If Len(hx) = 1 Then hx = "0" & hx
             an = an & "<span style='position:absolute;left:960;top:" & _
                 CStr(10 + a * 14) & ";width:20;font-size:14;height:14;" & _
@@ -190,10 +190,10 @@ Partial Friend Class frmMain
     ByVal e As System.EventArgs) Handles mnuTab.Click
 
         If dowhat = "person" Then doperson()
-        Dim fn() As String = {"", "br", "as", "lu", "ps", "em", "es"}
+        Dim mealid() As String = {"", "br", "as", "lu", "ps", "em", "es"}
         ' Counts, per nutrient number, how many foods returned warn "N". Index 0 is unused.
         Dim miss(46) As Int32
-        Dim nuttype As nuttype
+        Dim nutrec As nuttype
 
         For a = 1 To 46
             tot(a) = 0
@@ -201,19 +201,19 @@ Partial Friend Class frmMain
         Next
 
         For a = 1 To 6
-            For c = 0 To WebBrowser3.Document.DomDocument.GetElementById(fn(a)).options.length - 1
+            For c = 0 To WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options.length - 1
                 cmd.CommandText = _
                     "select anum from foods where fname='" & _
-                    Replace(WebBrowser3.Document.DomDocument.GetElementById(fn(a)).options(c).text, "'", "''") & _
+                    Replace(WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options(c).text, "'", "''") & _
                     "'"
                 rs.Close()
                 rs = cmd.Execute()
                 ' Unlike the chart, all 46 nutrient numbers are totalled here, with each value
                 ' scaled by weight/100.
                 For b = 1 To 46
-                    nuttype = nutan(rs.Fields("anum").Value, b)
-                    tot(b) = tot(b) + nuttype.nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(fn(a) & "2").options(c).text) / 100
-                    If nuttype.warn = "N" Then miss(b) += 1
+                    nutrec = nutan(rs.Fields("anum").Value, b)
+                    tot(b) = tot(b) + nutrec.nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(mealid(a) & "2").options(c).text) / 100
+                    If nutrec.warn = "N" Then miss(b) += 1
                 Next
             Next
         Next

@@ -21,7 +21,7 @@ Partial Friend Class frmMain
         Dim enn1, enn2 As Single
 		' Receives one record from file number 1 through FileGet; only its nutr field is used
 		' here, as the energy figure.
-		Dim oddr As nuttype
+		Dim nutrec As nuttype
 		Dim anbit As String
         Dim numbit As String
         ' Next free index in the prch list; index 0 is never overwritten.
@@ -60,8 +60,8 @@ Partial Friend Class frmMain
                 ' Runs only when both lists have a selection; And evaluates both sides.
                 If WebBrowser1.Document.DomDocument.GetElementById("put1").selectedIndex > -1 And WebBrowser1.Document.DomDocument.GetElementById("put2").selectedIndex > -1 Then
 
-                    ' Sets defaults in oddr before the two record reads below overwrite it.
-                    oddr.nutr = 0 : oddr.warn = "N"
+                    ' Sets defaults in nutrec before the two record reads below overwrite it.
+                    nutrec.nutr = 0 : nutrec.warn = "N"
 
                     ' a and b are shared variables, not locals, so later code in this class also
                     ' sees these indexes.
@@ -83,15 +83,15 @@ Partial Friend Class frmMain
                     ' already be open.
                     d = (rs.Fields("anum").Value - 1) * 46
                     d = d + 1
-                    FileGet(1, oddr, d)
-                    enn1 = oddr.nutr
+                    FileGet(1, nutrec, d)
+                    enn1 = nutrec.nutr
 
                     cmd.CommandText = "Select * from foods where fname='" & Replace(WebBrowser1.Document.DomDocument.GetElementById("put2").options(b).text, "'", "''") & "'"
                     rs.Close() : rs = cmd.Execute
                     d = (rs.Fields("anum").Value - 1) * 46
                     d = d + 1
-                    FileGet(1, oddr, d)
-                    enn2 = oddr.nutr
+                    FileGet(1, nutrec, d)
+                    enn2 = nutrec.nutr
 
                     ' Equal values, including both zero, get a fixed sentence. In the two branches
                     ' below the divisor is always the larger energy, so a zero can never be
