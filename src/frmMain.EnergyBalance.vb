@@ -29,10 +29,9 @@ Partial Friend Class frmMain
                 cmd.CommandText = "select anum from foods where fname='" & Replace(WebBrowser3.Document.DomDocument.GetElementById(mealid(a)).options(c).text, "'", "''") & "'"
                 rs.Close()
                 rs = cmd.Execute()
-                b = 24
                 ' The amount at the same position c in the paired list scales the food's value
                 ' after dividing by 100, so an amount of 150 adds 1.5 times the value.
-                tot(b) = tot(b) + nutan(rs.Fields("anum").Value, b).nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(mealid(a) & "2").options(c).text) / 100
+                tot(24) = tot(24) + nutan(rs.Fields("anum").Value, 24).nutr * Val(WebBrowser3.Document.DomDocument.GetElementById(mealid(a) & "2").options(c).text) / 100
             Next c
         Next a
         Dim predwt As Single

@@ -90,7 +90,7 @@ Partial Friend Class frmMain
                             If nutrec.warn = "N" Then miss(p) += 1
                             ' Each food adds nutr × portion / 100. For example, nutr 12 with
                             ' portion 150 adds 18 to tot(p).
-                            tot(p) = CSng(tot(p) + ((nutrec.nutr * Val(foo)) / 100))
+                            tot(p) = tot(p) + nutrec.nutr * Val(foo) / 100
                         Next p
                     Next a
                 Next c
@@ -116,7 +116,7 @@ Partial Friend Class frmMain
             cmd.CommandText = "select wt from person"
             rs.Close()
             rs = cmd.Execute
-            x = CSng(rs.Fields("wt").Value)
+            x = rs.Fields("wt").Value
             t = (t * x) / 4
             'Must multiply t by wt
             an = "<TABLE CELLSPACING=0 WIDTH=854 STYLE='border:2 solid GreenYellow;font-size:14;background-color:CornSilk;padding:2'>"
@@ -133,29 +133,29 @@ Partial Friend Class frmMain
                 'Body Mass Lost
                 x = t - tot(24)
                 'convert to g/w 1kcal = 4.184 kJ
-                x = CSng((x * 7 * 4.184) / 1000)
+                x = x * 7 * 4.184 / 1000
                 ' The loss and gain branches apply identical arithmetic to the absolute
                 ' difference. Only the caption differs.
                 x *= 32 'dbc is only acurate against 1 life day
-                x = CSng(x / 453.6)
-                an += "Predicted loss/week: " & CStr(Math.Round(x, 2)) & " lb"
+                x = x / 453.6
+                an += "Predicted loss/week: " & Math.Round(x, 2) & " lb"
             ElseIf tot(24) = t Then
                 an += "Predicted to maintain weight"
             Else
                 x = tot(24) - t
                 'convert to g/w 1kcal = 4.184 kJ
-                x = CSng((x * 7 * 4.184) / 1000)
+                x = x * 7 * 4.184 / 1000
                 x *= 32 'dbc is only acurate against 1 life day
-                x = CSng(x / 453.6)
-                an += "Predicted gain/week: " & CStr(Math.Round(x, 2)) & " lb"
+                x = x / 453.6
+                an += "Predicted gain/week: " & Math.Round(x, 2) & " lb"
             End If
             an += "</td><td style='border:2 solid GreenYellow'>Predicted weight: "
             'Convert to kgs
-            an = an & CStr(Math.Round(predwt, 0)) & " kg (" & CStr(Math.Round(predwt / 0.4536, 0)) & " lb)</td><td style='border:2 solid GreenYellow;background-color:"
+            an = an & Math.Round(predwt, 0) & " kg (" & Math.Round(predwt / 0.4536, 0) & " lb)</td><td style='border:2 solid GreenYellow;background-color:"
             cmd.CommandText = "select ht from person"
             rs.Close()
             rs = cmd.Execute
-            x = CSng(rs.Fields("ht").Value)
+            x = rs.Fields("ht").Value
             ' The BMI is predwt divided by the square of ht. For predwt 70 and ht 1.75, that is
             ' 70/3.0625 = 22.86, which falls in the "green" band. The same expression is recomputed for the
             ' displayed value.
@@ -200,7 +200,7 @@ Partial Friend Class frmMain
                 If drv(ord(b)) > 0 Then
                     'Convert rainbow value to RGB hex number for color
                     ratio = tot(ord(b)) * 255 / drv(ord(b))
-                    p = CInt(255 - Int(ratio))
+                    p = 255 - Int(ratio)
                     If p < 0 Then p = 0 'force minimum value to zero
                     st = Hex(p)
                     ' Hex drops leading zeros, so single digits are padded to keep the colour six
@@ -225,10 +225,10 @@ Partial Friend Class frmMain
             ' label. At a = 46, p = 255 gives #FFFFFF at top 654, next to the 0% label.
             For a = 0 To 46
                 'Convert to Hex
-                p = CInt(Int(255 * (a) / 46))
+                p = Int(255 * a / 46)
                 st = Hex(p)
                 If Len(st) = 1 Then st = "0" & st
-                an = an & "<span style='position:absolute;left:960;top:" & CStr(10 + (a * 14)) & ";width:20;font-size:14;height:14;background-color:#" & st & st & "FF'></span>"
+                an = an & "<span style='position:absolute;left:960;top:" & 10 + a * 14 & ";width:20;font-size:14;height:14;background-color:#" & st & st & "FF'></span>"
             Next a
             an += "<span style='position:absolute;left:930;top:0;font-size:10'>DRV</SPAN>"
             an += "<span style='position:absolute;left:930;top:14;font-size:10'>100%</SPAN>"
@@ -254,46 +254,46 @@ Partial Friend Class frmMain
                 Next b
                 an += "</TR><TR ALIGN=CENTER>"
                 For b = 1 + ((c - 1) * 7) To c * 7
-                    an = an & "<TD>" & CStr(Math.Round(tot(nun(b)), dec(nun(b))))
+                    an = an & "<TD>" & Math.Round(tot(nun(b)), dec(nun(b)))
                     'Calculate %energy if relevant
                     If tot(1) > 0 Then
                         If nun(b) = 2 Then '2=total fat,3=sat fat
                             ' Each percentage is tot(n) × factor / tot(1), rounded to one decimal
                             ' place. With tot(2) = 70 and tot(1) = 8000, that is 70×3700/8000 =
                             ' 32.4%E.
-                            an += "<br>(" & CStr(Math.Round(tot(2) * 3700 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(2) * 3700 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 3 Then
-                            an += "<br>(" & CStr(Math.Round(tot(3) * 3700 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(3) * 3700 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 20 Then ' 20 = alcohol
-                            an += "<br>(" & CStr(Math.Round(tot(20) * 2900 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(20) * 2900 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 25 Then ' 25 = complex carbs
-                            an += "<br>(" & CStr(Math.Round(tot(25) * 1600 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(25) * 1600 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 6 Then 'sugars
-                            an += "<br>(" & CStr(Math.Round(tot(6) * 1700 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(6) * 1700 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 29 Then 'water sol veg fibre
-                            an += "<br>(" & CStr(Math.Round(tot(29) * 1600 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(29) * 1600 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 27 Then
-                            an += "<br>(" & CStr(Math.Round(tot(27) * 1600 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(27) * 1600 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 28 Then
-                            an += "<br>(" & CStr(Math.Round(tot(28) * 1600 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(28) * 1600 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 4 Then
-                            an += "<br>(" & CStr(Math.Round(tot(4) * 1600 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(4) * 1600 / tot(1), 1) & "%E)"
                         End If
                         If nun(b) = 45 Then 'organic acid
-                            an += "<br>(" & CStr(Math.Round(tot(45) * 2900 / tot(1), 1)) & "%E)"
+                            an += "<br>(" & Math.Round(tot(45) * 2900 / tot(1), 1) & "%E)"
                         End If
                     End If
                     ' This is the count of foods flagged "N" for this nutrient across all files
                     ' read, not a per-day average.
-                    If miss(nun(b)) > 0 Then an += "<br><font color=red>" & CStr(miss(nun(b))) & "N</font>"
+                    If miss(nun(b)) > 0 Then an += "<br><font color=red>" & miss(nun(b)) & "N</font>"
                     an += "</TD>"
                 Next b
                 an += "</TR>"
@@ -377,7 +377,7 @@ Partial Friend Class frmMain
             ' The met value is mapped onto a green shade #xxFFxx. Met 9 gives 127.5, then Int
             ' gives 127, so opcolor = 128, giving hex 80 and colour #80FF80. Higher met values give a
             ' deeper green.
-            opcolor = CSng(rs.Fields("met").Value * 255 / 18)
+            opcolor = rs.Fields("met").Value * 255 / 18
             opcolor = 255 - Int(opcolor)
             rgbval = Hex(opcolor)
             If Len(rgbval) = 1 Then rgbval = "0" & rgbval
@@ -385,7 +385,7 @@ Partial Friend Class frmMain
             WebBrowser2.Document.DomDocument.GetElementById("today").options(a).style.backgroundColor = rgbval
             ' The first six characters of the existing option text are kept. The first 16
             ' characters of the activity name are appended after them.
-            WebBrowser2.Document.DomDocument.GetElementById("today").options(a).text = Mid(WebBrowser2.Document.DomDocument.GetElementById("today").options(a).text, 1, 6) & Mid(CStr(rs.Fields("activity").Value), 1, 16)
+            WebBrowser2.Document.DomDocument.GetElementById("today").options(a).text = Mid(WebBrowser2.Document.DomDocument.GetElementById("today").options(a).text, 1, 6) & Mid(rs.Fields("activity").Value, 1, 16)
             WebBrowser2.Document.DomDocument.GetElementById("metactdo").options(a).text = rs.Fields("activity").Value
             WebBrowser2.Document.DomDocument.GetElementById("metfigdo").options(a).text = rs.Fields("met").Value
         Next a

@@ -139,7 +139,7 @@ Partial Friend Class frmMain
             hx = Hex(channel)
             If Len(hx) = 1 Then hx = "0" & hx
             an = an & "<span style='position:absolute;left:960;top:" & _
-                CStr(10 + a * 14) & ";width:20;font-size:14;height:14;" & _
+                10 + a * 14 & ";width:20;font-size:14;height:14;" & _
                 "background-color:#" & hx & hx & "FF'></span>"
         Next
         ' The percentage labels sit beside the strip at roughly quarter intervals between the top

@@ -81,15 +81,13 @@ Partial Friend Class frmMain
                     ' Converts the food's anum into a record position for FileGet. For anum 3 it
                     ' gives (3-1)*46 + 1 = 93, and record 93 is read from file 1, which must
                     ' already be open.
-                    d = (rs.Fields("anum").Value - 1) * 46
-                    d = d + 1
+                    d = (rs.Fields("anum").Value - 1) * 46 + 1
                     FileGet(1, nutrec, d)
                     enn1 = nutrec.nutr
 
                     cmd.CommandText = "Select * from foods where fname='" & Replace(WebBrowser1.Document.DomDocument.GetElementById("put2").options(b).text, "'", "''") & "'"
                     rs.Close() : rs = cmd.Execute
-                    d = (rs.Fields("anum").Value - 1) * 46
-                    d = d + 1
+                    d = (rs.Fields("anum").Value - 1) * 46 + 1
                     FileGet(1, nutrec, d)
                     enn2 = nutrec.nutr
 
