@@ -1,4 +1,4 @@
-' Jobs 10 to 15: the food window (mnuFoo, Find Foods, Timer1_Tick "foods"), opencolor, Compare Foods.
+' The food window (mnuFoo, Find Foods, Timer1_Tick "foods"), opencolor, Compare Foods.
 Imports System.Net
 Imports System.Text.RegularExpressions
 

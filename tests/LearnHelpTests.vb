@@ -1,4 +1,4 @@
-' Jobs 26 to 30: the Learn pages, Portions, the video, Help, and the day saved at closing.
+' The Learn pages, Portions, the video, Help, and the day saved at closing.
 Imports System.ComponentModel
 Imports System.IO
 

@@ -1,4 +1,4 @@
-' Jobs 17 to 24: the Output menu and the day files. drv is group 5 "Male 19-50" (energy 10600 kJ).
+' The Output menu and the day files. drv is group 5 "Male 19-50" (energy 10600 kJ).
 ' The day's meals: Breakfast Bran flakes, fortified 45 g and Semi-skimmed milk 200 g, Lunch Fish
 ' fingers, grilled 84 g, Evening Meal Shepherd's pie 250 g.
 Imports System.IO

@@ -1,4 +1,4 @@
-' Jobs 5 and 6 (Personal), 7 to 9 (Activity) and 16 (energy balance). The fixture's file holds the
+' Personal, Activity and the energy balance. The fixture's file holds the
 ' person agesex 5 "Male 19-50", age 52, 95 kg, 1.75 m, and the day of metdiet type 2 with Running at
 ' 40-43 and Swimming slowly at 78-81: METs 131.8 + 4 * (10 - 1.5) + 4 * (6 - 1) = 185.8.
 Imports System.Linq

@@ -1,4 +1,4 @@
-' Jobs 1 to 4 (the start) and 25 (Exit): the jobs that end the program run the built dcolour.exe as a
+' The start and File > Exit: the ones that end the program run the built dcolour.exe as a
 ' child process under the same display, answered with xdotool.
 Imports System.IO
 
