@@ -147,7 +147,7 @@ Partial Friend Class frmMain
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Public WithEvents mnuCereals As System.Windows.Forms.MenuItem
     ''' <summary>
-    ''' Fi1 to Fi4 are Public like mnuCereals, while the Fi entries after them are Friend; all are
+    ''' Fi1 to Fi4 are Public like mnuCereals, as are the Fi entries after them; all are
     ''' WithEvents, so Click handlers can attach with Handles clauses.
     ''' </summary>
     Public WithEvents Fi1 As System.Windows.Forms.MenuItem
