@@ -110,9 +110,9 @@ Partial Friend Class frmMain
             Next a
             'Get bmr 
             predwt = (tot(24) * 4) / t
-            ' predwt is computed from the averaged tot(24) before t is rescaled by the stored weight.
-            ' Predicted weight therefore uses the unscaled t, while the expenditure shown uses the
-            ' scaled one.
+            ' predwt is computed from the averaged tot(24) before t is rescaled by the stored
+            ' weight. Predicted weight therefore uses the unscaled t, while the expenditure shown
+            ' uses the scaled one.
             cmd.CommandText = "select wt from person"
             rs.Close()
             rs = cmd.Execute
@@ -157,8 +157,8 @@ Partial Friend Class frmMain
             rs = cmd.Execute
             x = rs.Fields("ht").Value
             ' The BMI is predwt divided by the square of ht. For predwt 70 and ht 1.75, that is
-            ' 70/3.0625 = 22.86, which falls in the "green" band. The same expression is recomputed for the
-            ' displayed value.
+            ' 70/3.0625 = 22.86, which falls in the "green" band. The same expression is
+            ' recomputed for the displayed value.
             Select Case Math.Round(predwt / (x ^ 2), 2)
                 Case Is < 18
                     an += "red"
@@ -375,8 +375,8 @@ Partial Friend Class frmMain
             rs.Close()
             rs = cmd.Execute
             ' The met value is mapped onto a green shade #xxFFxx. Met 9 gives 127.5, then Int
-            ' gives 127, so opcolor = 128, giving hex 80 and colour #80FF80. Higher met values give a
-            ' deeper green.
+            ' gives 127, so opcolor = 128, giving hex 80 and colour #80FF80. Higher met values
+            ' give a deeper green.
             opcolor = rs.Fields("met").Value * 255 / 18
             opcolor = 255 - Int(opcolor)
             rgbval = Hex(opcolor)

@@ -80,9 +80,9 @@ Partial Friend Class frmMain
                         If drv(ord(b)) > 0 Then
                             ' The shade runs from white towards blue as intake approaches the
                             ' reference. With nutr 5 and drv 10, ratio is 127.5 and Int gives 127,
-                            ' so channel is 128 and the colour is #8080FF. Anything at or above the
-                            ' reference gives a negative channel, which is clamped to 0 for pure blue
-                            ' #0000FF.
+                            ' so channel is 128 and the colour is #8080FF. Anything at or above
+                            ' the reference gives a negative channel, which is clamped to 0 for
+                            ' pure blue #0000FF.
                             ratio = nutrec.nutr * 255 / drv(ord(b))
                             channel = 255 - Int(ratio)
                             If channel < 0 Then channel = 0
